@@ -1,0 +1,120 @@
+Imports VB = Microsoft.VisualBasic
+Imports System.Environment
+
+Public Class ConfigOpt
+
+    ''' <summary>
+    ''' The settings file sits beside the executable, so every run from the same folder shares one
+    ''' set of options.
+    ''' </summary>
+    Private Shared fname As String = Application.StartupPath & "\dpfcfg.ini"
+    Private Shared vlist As New Collection 'Collection to store all entries
+    Private Shared initialized As Boolean = False
+    Public Shared DPFCurDir As String  'Current directory for default file
+    Public Shared ConfigLoaded As Boolean
+
+
+    Public Shared Function GetOption(ByVal optstring As String) As String
+        'Returns a configuration value given the key "optstring"
+        If Not initialized Then Initialize() 'Make sure everything is loaded
+        Try
+            ' A missing key makes Item throw, and the Catch turns that into an empty string.
+            ' Callers cannot tell an absent key from an empty value. Leading blanks are stripped
+            ' from the value.
+            GetOption = LTrim(vlist.Item(optstring))
+        Catch
+            GetOption = ""
+        End Try
+    End Function
+
+    Public Shared Sub SetOption(ByVal optstring As String, ByVal value As String)
+        'Sets the configuration value given the key "optstring"
+        If Not initialized Then Initialize() 'Make sure everything is loaded
+        Dim options As Integer
+        'Since the Collection object does not have the ability to add
+        'or replace an existing item, we always see if the item already exists.
+        For options = 1 To vlist.Count()
+            If vlist.Item(options) = optstring Then 'If the item already exists,
+                vlist.Remove(options) 'then we want to remove it
+                Exit For
+            End If
+        Next
+        'Now add the new item
+        vlist.Add(value, optstring)
+        Store()
+    End Sub
+
+    Public Shared Sub Store()
+        'Write out config list to file
+        'No parameters, no return values
+        Dim file_num, option_num As Integer
+        Dim itm As String
+        'Get free file number to write with
+        file_num = FreeFile()
+        ' Nothing is written unless the file was read on load, so a missing or unreadable file is
+        ' never created here.
+        If ConfigLoaded Then
+            ' Output mode empties the file before the entries are written back.
+            FileSystem.FileOpen(file_num, fname, OpenMode.Output)
+            option_num = 1
+            'Loop through the items in our option item collection
+            'and write them out in standard form
+            Do
+                itm = vlist.Item(option_num)
+                FileSystem.PrintLine(file_num, vlist.Item(itm & "int") & "=" & vlist.Item(itm))
+                option_num = option_num + 1
+            Loop Until (option_num > vlist.Count)
+
+            FileSystem.FileClose(file_num)
+        End If
+    End Sub
+
+    Private Shared Sub Initialize()
+        Dim ib, jb, retval As Integer
+        Dim setting, value As String
+        Try
+            FileSystem.FileOpen(1, fname, OpenMode.Input)
+            ConfigLoaded = True
+            Do Until FileSystem.EOF(1)
+                'Load configuration entry from file
+                setting = FileSystem.LineInput(1)
+                'Break the setting into two parts:
+                'setting name and actual setting value
+                'However the first character is the integer flag that 
+                'contains format information for the setting
+                ib = InStr(setting, "=")
+                'save entire line minus initial character as the value of the setting
+                If ib <> 0 Then 'Make sure there are no errors in the code
+                    ' Only the first "=" splits the line. For example, "a=b=c" gives ib 2, so the
+                    ' key is "a" and the value is "b=c".
+                    value = Microsoft.VisualBasic.Right(setting, Len(setting) - ib)
+                    setting = Microsoft.VisualBasic.Left(setting, ib - 1)
+                    jb = vlist.Count
+                    If jb > 0 Then
+                        retval = 1
+                        Do While retval < jb
+                            If vlist.Item(retval) = value Then
+                                vlist.Remove(retval)
+                                retval = jb
+                            End If
+                            retval = retval + 1
+                        Loop
+                    End If
+
+                    ' A key repeated in the file makes Add throw, and loading then ends in the
+                    ' Catch below.
+                    vlist.Add(value, setting)
+                End If
+            Loop
+            FileSystem.FileClose(1)
+            ' This stays False after a failed load, so the next GetOption or SetOption tries the
+            ' file again.
+            Initialized = True
+        Catch
+            ConfigLoaded = False
+
+        End Try
+
+    End Sub
+
+End Class
