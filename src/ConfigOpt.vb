@@ -9,6 +9,7 @@ Public Class ConfigOpt
     ''' </summary>
     Private Shared fname As String = Application.StartupPath & "\dpfcfg.ini"
     Private Shared vlist As New Collection 'Collection to store all entries
+    Private Shared klist As New Collection 'The keys of vlist, in the same order
     Private Shared initialized As Boolean = False
     Public Shared DPFCurDir As String  'Current directory for default file
     Public Shared ConfigLoaded As Boolean
@@ -30,24 +31,14 @@ Public Class ConfigOpt
     Public Shared Sub SetOption(ByVal optstring As String, ByVal value As String)
         'Sets the configuration value given the key "optstring"
         If Not initialized Then Initialize() 'Make sure everything is loaded
-        Dim options As Integer
-        'Since the Collection object does not have the ability to add
-        'or replace an existing item, we always see if the item already exists.
-        For options = 1 To vlist.Count()
-            If vlist.Item(options) = optstring Then 'If the item already exists,
-                vlist.Remove(options) 'then we want to remove it
-                Exit For
-            End If
-        Next
-        'Now add the new item
-        vlist.Add(value, optstring)
+        put(optstring, value)
         Store()
     End Sub
 
     Public Shared Sub Store()
         'Write out config list to file
         'No parameters, no return values
-        Dim file_num, option_num As Integer
+        Dim file_num As Integer
         Dim itm As String
         'Get free file number to write with
         file_num = FreeFile()
@@ -56,21 +47,17 @@ Public Class ConfigOpt
         If ConfigLoaded Then
             ' Output mode empties the file before the entries are written back.
             FileSystem.FileOpen(file_num, fname, OpenMode.Output)
-            option_num = 1
-            'Loop through the items in our option item collection
-            'and write them out in standard form
-            Do
-                itm = vlist.Item(option_num)
-                FileSystem.PrintLine(file_num, vlist.Item(itm & "int") & "=" & vlist.Item(itm))
-                option_num = option_num + 1
-            Loop Until (option_num > vlist.Count)
+            'Loop through the keys and write each entry out in standard form
+            For Each itm In klist
+                FileSystem.PrintLine(file_num, itm & "=" & vlist.Item(itm))
+            Next
 
             FileSystem.FileClose(file_num)
         End If
     End Sub
 
     Private Shared Sub Initialize()
-        Dim ib, jb, retval As Integer
+        Dim ib As Integer
         Dim setting, value As String
         Try
             FileSystem.FileOpen(1, fname, OpenMode.Input)
@@ -89,21 +76,8 @@ Public Class ConfigOpt
                     ' key is "a" and the value is "b=c".
                     value = Microsoft.VisualBasic.Right(setting, Len(setting) - ib)
                     setting = Microsoft.VisualBasic.Left(setting, ib - 1)
-                    jb = vlist.Count
-                    If jb > 0 Then
-                        retval = 1
-                        Do While retval < jb
-                            If vlist.Item(retval) = value Then
-                                vlist.Remove(retval)
-                                retval = jb
-                            End If
-                            retval = retval + 1
-                        Loop
-                    End If
-
-                    ' A key repeated in the file makes Add throw, and loading then ends in the
-                    ' Catch below.
-                    vlist.Add(value, setting)
+                    ' A key repeated in the file keeps its last value.
+                    put(setting, value)
                 End If
             Loop
             FileSystem.FileClose(1)
@@ -115,6 +89,17 @@ Public Class ConfigOpt
 
         End Try
 
+    End Sub
+
+    Private Shared Sub put(ByVal key As String, ByVal value As String)
+        'Since the Collection object does not have the ability to replace
+        'an existing item, an existing key is removed first.
+        If vlist.Contains(key) Then
+            vlist.Remove(key)
+            klist.Remove(key)
+        End If
+        vlist.Add(value, key)
+        klist.Add(key, key)
     End Sub
 
 End Class

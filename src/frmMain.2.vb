@@ -36,8 +36,7 @@ Partial Public Class frmMain
     Public Shared do_not_delete As Boolean
 
  
-    Private Sub btnTransferTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
+    Private Sub btnTransferTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTransferTo.Click
         Dim frm As New frmExportReport
         Dim FSO As Object
         Dim objFolder As Object
@@ -234,7 +233,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         delete()
     End Sub
 
@@ -329,7 +328,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub btnUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUp.Click
         up_one()
     End Sub
 
@@ -399,7 +398,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub btnTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTop.Click
         send_to_top()
     End Sub
 
@@ -453,7 +452,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBottom.Click
         send_to_end()
     End Sub
 
@@ -504,7 +503,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btnDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDown.Click
         down_one()
     End Sub
 
@@ -568,16 +567,14 @@ Partial Public Class frmMain
     End Sub
 
     ' drag and drop
-    Private Sub ListView1_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs)
-
+    Private Sub ListView1_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles ListView1.ItemDrag
         Me.ListView1.AllowDrop = True
         ' The selected items collection is the drag data that DragEnter checks for by type name.
         Me.ListView1.DoDragDrop(Me.ListView1.SelectedItems, DragDropEffects.Move)
 
     End Sub
 
-    Private Sub ListView1_DragOver(ByVal sender As Object, ByVal e As DragEventArgs)
-
+    Private Sub ListView1_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles ListView1.DragOver
         Static lockTaken As Boolean = False
 
         ' File drops from outside are flagged in the shared ext field. Internal moves need a row
@@ -615,8 +612,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub ListView1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
-
+    Private Sub ListView1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView1.DragEnter
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             e.Effect = DragDropEffects.Copy
         Else

@@ -44,7 +44,7 @@ Partial Public Class frmMain
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
 
 
-    Private Sub ListView1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub ListView1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView1.DragDrop
         Dim dropLocation As Point = New Point(e.X, e.Y)
         Dim targetPoint As Point = ListView1.PointToClient(dropLocation)
         Dim overItem As ListViewItem = ListView1.GetItemAt(targetPoint.X, targetPoint.Y)
@@ -95,8 +95,6 @@ Partial Public Class frmMain
 
             Dim item(a.Length - 1) As ListViewItem
 
-            Dim tag As TagItem 'to take stat info from a tagged file
-
             Dim continue_file As Boolean
             continue_file = True
             For n = 0 To a.Length - 1
@@ -114,35 +112,7 @@ Partial Public Class frmMain
                         If check_supported(filetype) = False Then
                             MessageBox.Show("Sorry, can't support this type of file: " & a_item, "File type problem!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Else
-                            tag = New TagItem(a_item)
-
-                            Select Case filetype
-                                Case "mp4", "mpg", "divx", "wmv", "avi", "mov", "mpeg", "3gp", "mpa", "asf"
-                                    CreateThumbNail(Application.StartupPath & "\film.jpg")
-
-                                    list_size += tag.FileSize
-                                Case "mp3", "wav"
-                                    CreateThumbNail(Application.StartupPath & "\music.jpg")
-                                    list_size += tag.FileSize
-                                Case "jpg", "jpeg", "bmp", "gif", "tif", "ico", "wmf"
-                                    CreateThumbNail(a_item)
-                                    ' A picture counts as unit_size when that is positive,
-                                    ' otherwise as its real file size. Films, music and other
-                                    ' types always use the file size.
-                                    If unit_size > 0 Then
-                                        list_size += unit_size
-                                    Else
-                                        list_size += tag.FileSize
-                                    End If
-                                Case Else
-                                    CreateThumbNail(Application.StartupPath & "\question.jpg")
-                                    list_size += tag.FileSize
-                            End Select
-
-                            ' The image index assumes CreateThumbNail has just appended exactly
-                            ' one image at the end of ImageList1.
-                            item(n) = New ListViewItem(tag.FileName, ImageList1.Images.Count - 1)
-                            item(n).Tag = tag
+                            item(n) = new_item(a_item)
                         End If
                     Catch ex As Exception
                         MessageBox.Show("Sorry, can't support this type of file: " & a_item, "File type problem!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -169,14 +139,7 @@ Partial Public Class frmMain
                     End If
                 Next
             End If
-            Timer1.Enabled = True
-            ProgressBar1.Value = 0
-            btnSave.Enabled = True
-            btnClear.Enabled = True
-            btnTransferTo.Enabled = True
-            mnuClear.Enabled = True
-            mnuSave.Enabled = True
-            mnuSaveAs.Enabled = True
+            list_filled()
             ext = False
         End If
 
@@ -185,7 +148,7 @@ Partial Public Class frmMain
         background("red")
     End Sub
 
-    Private Sub ListView1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ListView1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ListView1.MouseMove
         Dim item As ListViewItem = Me.ListView1.GetItemAt(e.X, e.Y)
 
         ' The tooltip is reset only when the hovered item changes, not on every mouse move.
@@ -202,7 +165,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ListView1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ListView1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.Click
         Dim tag As TagItem
 
         tag = ListView1.SelectedItems(0).Tag
@@ -219,7 +182,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub Timer1_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+    Private Sub Timer1_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles Timer1.Elapsed
         If ListView1.Items.Count = 0 Or dpf_on = False Then
             Exit Sub
         End If
@@ -244,7 +207,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         If open_file <> "" Then
             save_file(open_file)
         Else
@@ -274,11 +237,11 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btndpf_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btndpf_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndpf.Click
         show_dpf()
     End Sub
 
-    Private Sub mnuShow_dpf_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuShow_dpf_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuShow_dpf.Click
         If mnuShow_dpf.Checked = False Then
             mnuShow_dpf.Checked = True
             show_dpf()
@@ -287,14 +250,12 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub mnuOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-
+    Private Sub mnuOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOpen.Click
         Open_dpf_file()
 
     End Sub
 
-    Private Sub mnuSave_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-
+    Private Sub mnuSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSave.Click
         If open_file <> "" Then
             save_file(open_file)
         Else
@@ -362,8 +323,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
+    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         Open_dpf_file()
 
     End Sub

@@ -12,6 +12,86 @@ Imports System.IO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents MainMenu1 As System.Windows.Forms.MainMenu
+    Friend WithEvents mnuFile As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOpen As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSetMMPlayer As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuWMP As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuPreview As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDPFfix As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExit As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuView As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuResetLayout As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFont As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSmallFont As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuMediumFont As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuLargeFont As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSetDest As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOpenDest As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuClearDest As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAbout As System.Windows.Forms.MenuItem
+    Friend WithEvents btnAddFiles As System.Windows.Forms.Button
+    Friend WithEvents btnDelete As System.Windows.Forms.Button
+    Friend WithEvents btnUp As System.Windows.Forms.Button
+    Friend WithEvents btnDown As System.Windows.Forms.Button
+    Friend WithEvents btnTop As System.Windows.Forms.Button
+    Friend WithEvents btnBottom As System.Windows.Forms.Button
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuOpenForEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenWith As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuOpenForMove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAddBkmk As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnOpen As System.Windows.Forms.Button
+    Friend WithEvents btnMagnify As System.Windows.Forms.Button
+    Friend WithEvents btndpf As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents btnFolderImport As System.Windows.Forms.Button
+    Friend WithEvents btnRotate_right As System.Windows.Forms.Button
+    Friend WithEvents btnRotate_left As System.Windows.Forms.Button
+    Friend WithEvents btnResetView As System.Windows.Forms.Button
+    Friend WithEvents btnBookMarks As System.Windows.Forms.Button
+    Friend WithEvents btnAddBookmark As System.Windows.Forms.Button
+
+    'Font sizes of View | Font Size
+    Const small As Single = 8.25!
+    Const medium As Single = 9.75!
+    Const large As Single = 11.25!
+
 #Region " Windows Form Designer generated code "
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -694,5 +774,469 @@ Partial Public Class frmMain
 
     End Sub
 #End Region
+
+    'Set by Form5 (Destination | Options) and by load_new_device
+    Public Shared filterstring As String
+    Public Shared file_extensions As String
+    Public Shared dest_size As Integer
+    Public Shared prefix_number As Integer
+    Public Shared use_batch As Boolean
+    Public Shared batch_size As Integer
+    Public Shared use_borders As Boolean
+    'The main window's list, size label and Clear Destination entry, for the other forms
+    Public Shared lv1 As ListView
+    Public Shared sizelabel As Label
+    Public Shared mnucleardestination As MenuItem
+
+    Private Sub frmMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        lv1 = ListView1
+        sizelabel = lblSize
+        mnucleardestination = mnuClearDest
+        bookmarks = New Microsoft.VisualBasic.Collection
+        version = Application.ProductVersion
+        dpf_FileList = New FileList(mnuFile, 4)
+
+        ToolTip1.SetToolTip(btnAddFiles, "Add files to the list")
+        ToolTip1.SetToolTip(btnFolderImport, "Add the files of a folder to the list")
+        ToolTip1.SetToolTip(btnTransferTo, "Export the list to the destination")
+        ToolTip1.SetToolTip(btnTop, "Move the selected items to the top")
+        ToolTip1.SetToolTip(btnUp, "Move the selected items up")
+        ToolTip1.SetToolTip(btnDown, "Move the selected items down")
+        ToolTip1.SetToolTip(btnBottom, "Move the selected items to the bottom")
+        ToolTip1.SetToolTip(btnDelete, "Remove the selected items from the list")
+        ToolTip1.SetToolTip(btnAddBookmark, "Bookmark the selected items")
+        ToolTip1.SetToolTip(btnRotate_left, "Turn the selected pictures to the left")
+        ToolTip1.SetToolTip(btnRotate_right, "Turn the selected pictures to the right")
+        ToolTip1.SetToolTip(btnBookMarks, "Go to the next bookmark")
+        ToolTip1.SetToolTip(btnMagnify, "Show or hide the magnifier")
+        ToolTip1.SetToolTip(btndpf, "Show or hide the DPF preview")
+        ToolTip1.SetToolTip(btnSave, "Save the list")
+        ToolTip1.SetToolTip(btnOpen, "Open a list")
+        ToolTip1.SetToolTip(btnClear, "Clear the list")
+        ToolTip1.SetToolTip(btnResetView, "Reset to default layout")
+
+        If ConfigOpt.GetOption("main_frm_x") <> "" Then
+            Me.Location = New Point(CInt(ConfigOpt.GetOption("main_frm_x")), CInt(ConfigOpt.GetOption("main_frm_y")))
+            Me.Height = CInt(ConfigOpt.GetOption("main_frm_height"))
+        End If
+        Select Case ConfigOpt.GetOption("thumbsize")
+            Case "0" : mnuNoThumbs_Click(mnuNoThumbs, e)
+            Case "1" : mnuthmbsmall_Click(mnuthmbsmall, e)
+            Case "3" : mnuthmblge_Click(mnuthmblge, e)
+            Case Else : mnuthmbmed_Click(mnuthmbmed, e)
+        End Select
+        For Each font_item As MenuItem In mnuFont.MenuItems
+            If font_item.Text = ConfigOpt.GetOption("font_size") Then mnuFontSize_Click(font_item, e)
+        Next
+        If ConfigOpt.GetOption("use_wmp") = "True" Then
+            mnuWMP.Checked = True
+        Else
+            mnuPreview.Checked = True
+        End If
+        load_settings()
+        clear_list()
+        If ConfigOpt.GetOption("large_on") = "True" Then toggle_preview()
+        If ConfigOpt.GetOption("dpf_on") = "True" Then show_dpf()
+    End Sub
+
+    'Takes the export settings that Form5's OK stores in dpfcfg.ini
+    Private Sub load_settings()
+        exp_width = Val(ConfigOpt.GetOption("exp_width"))
+        exp_height = Val(ConfigOpt.GetOption("exp_height"))
+        unit_size = Val(ConfigOpt.GetOption("unit_size"))
+        filterstring = ConfigOpt.GetOption("filterstring")
+        file_extensions = ConfigOpt.GetOption("file_extensions")
+        dest_size = Val(ConfigOpt.GetOption("dest_size"))
+        prefix_number = Val(ConfigOpt.GetOption("prefix_number"))
+        delete_subfolder = ConfigOpt.GetOption("delete_subfolder") = "True"
+        delete_files = ConfigOpt.GetOption("delete_files") = "True"
+        use_prefix = ConfigOpt.GetOption("use_prefix") = "True"
+        use_batch = ConfigOpt.GetOption("use_batch") = "True"
+        batch_size = Val(ConfigOpt.GetOption("batch_size"))
+        use_borders = ConfigOpt.GetOption("use_borders") = "True"
+        current_device = Val(ConfigOpt.GetOption("current_device"))
+        current_devicename = ConfigOpt.GetOption("current_devicename")
+        file_destination = ConfigOpt.GetOption("file_destination")
+        mnuClearDest.Enabled = delete_subfolder Or delete_files
+    End Sub
+
+    'Makes device number device_no current, with the settings of its record in dpfcfg.ini
+    Private Sub load_new_device(ByVal device_no As Integer, ByVal device_name As String)
+        Dim fields() As String = ConfigOpt.GetOption("device" & device_no).Split("%"c)
+        Dim keys() As String = {"", "exp_size", "exp_width", "exp_height", "use_borders", "use_batch", "batch_size", _
+            "file_extensions", "filterstring", "checkstring", "delete_subfolder", "delete_files", "dest_size_index", "dest_size", "unit_size"}
+        For i As Integer = 1 To keys.Length - 1
+            ConfigOpt.SetOption(keys(i), fields(i))
+        Next
+        ConfigOpt.SetOption("current_device", device_no.ToString)
+        ConfigOpt.SetOption("current_devicename", device_name)
+        load_settings()
+    End Sub
+
+    Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuExit.Click
+        Me.Close()
+    End Sub
+
+    Private Sub mnuFontSize_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSmallFont.Click, mnuMediumFont.Click, mnuLargeFont.Click
+        mnuSmallFont.Checked = sender Is mnuSmallFont
+        mnuMediumFont.Checked = sender Is mnuMediumFont
+        mnuLargeFont.Checked = sender Is mnuLargeFont
+        If mnuSmallFont.Checked Then Me.Font = New Font("Arial", small)
+        If mnuMediumFont.Checked Then Me.Font = New Font("Arial", medium)
+        If mnuLargeFont.Checked Then Me.Font = New Font("Arial", large)
+        ConfigOpt.SetOption("font_size", CType(sender, MenuItem).Text)
+    End Sub
+
+    Private Sub mnuWMP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuWMP.Click, mnuPreview.Click
+        mnuWMP.Checked = sender Is mnuWMP
+        mnuPreview.Checked = Not mnuWMP.Checked
+        ConfigOpt.SetOption("use_wmp", mnuWMP.Checked.ToString)
+    End Sub
+
+    'Pale tints: red changed since saved, green saved, yellow empty
+    Private Sub background(ByVal colour As String)
+        Select Case colour
+            Case "red"
+                ListView1.BackColor = Color.MistyRose
+            Case "green"
+                ListView1.BackColor = Color.Honeydew
+            Case "yellow"
+                ListView1.BackColor = Color.LightYellow
+        End Select
+    End Sub
+
+    Private Sub update_size()
+        Dim size_string As String = "("
+        Dim test As Integer
+        If list_size > 1024 Then
+            size_string = size_string & Int(list_size / 1024).ToString & "Mb"
+        Else
+            size_string = size_string & list_size.ToString & "kB"
+        End If
+        size_string = size_string & " Exported"
+        If dest_size > 0 Then
+            test = CInt(Int(100 * list_size / dest_size))
+            size_string = size_string & "/" & test.ToString & "%)"
+        Else
+            size_string = size_string & ")"
+        End If
+        lblSize.Text = size_string
+        If test > 100 Then
+            lblSize.ForeColor = Color.Red
+        Else
+            lblSize.ForeColor = Color.Black
+        End If
+    End Sub
+
+    'The buttons that act on list items
+    Private Sub enable_action(ByVal enable As Boolean)
+        btnDelete.Enabled = enable
+        btnUp.Enabled = enable
+        btnDown.Enabled = enable
+        btnTop.Enabled = enable
+        btnBottom.Enabled = enable
+        btnRotate_left.Enabled = enable
+        btnRotate_right.Enabled = enable
+        btnAddBookmark.Enabled = enable
+        btnBookMarks.Enabled = enable
+        btnMagnify.Enabled = enable
+        btndpf.Enabled = enable
+    End Sub
+
+    'file_extensions is "ixmelix" and the allowed extensions run together, or "ixmelix*.*"
+    Private Function check_supported(ByVal extension As String) As Boolean
+        Return Microsoft.VisualBasic.Right(file_extensions, 1) = "*" Or InStr(file_extensions, extension) > 0
+    End Function
+
+    'A picture read through a stream (GDI+ can't open a path holding "\"), or the placeholder
+    'for a film, music or any other type
+    Public Shared Function picture_of(ByVal filename As String) As Bitmap
+        Select Case filename.Substring(filename.LastIndexOf(".") + 1).ToLower
+            Case "jpg", "jpeg", "bmp", "gif", "tif", "ico", "wmf"
+            Case "mp4", "mpg", "divx", "wmv", "avi", "mov", "mpeg", "3gp", "mpa", "asf"
+                filename = Application.StartupPath & "\film.jpg"
+            Case "mp3", "wav"
+                filename = Application.StartupPath & "\music.jpg"
+            Case Else
+                filename = Application.StartupPath & "\question.jpg"
+        End Select
+        Return New Bitmap(New MemoryStream(File.ReadAllBytes(filename)))
+    End Function
+
+    'A list item for the file, with its thumbnail; list_size counts it
+    Private Function new_item(ByVal a_item As String) As ListViewItem
+        Dim tag As New TagItem(a_item)
+        Dim filetype As String = a_item.Substring(a_item.LastIndexOf(".") + 1).ToLower
+        Select Case filetype
+            Case "mp4", "mpg", "divx", "wmv", "avi", "mov", "mpeg", "3gp", "mpa", "asf"
+                CreateThumbNail(Application.StartupPath & "\film.jpg")
+
+                list_size += tag.FileSize
+            Case "mp3", "wav"
+                CreateThumbNail(Application.StartupPath & "\music.jpg")
+                list_size += tag.FileSize
+            Case "jpg", "jpeg", "bmp", "gif", "tif", "ico", "wmf"
+                CreateThumbNail(a_item)
+                ' A picture counts as unit_size when that is positive,
+                ' otherwise as its real file size. Films, music and other
+                ' types always use the file size.
+                If unit_size > 0 Then
+                    list_size += unit_size
+                Else
+                    list_size += tag.FileSize
+                End If
+            Case Else
+                CreateThumbNail(Application.StartupPath & "\question.jpg")
+                list_size += tag.FileSize
+        End Select
+
+        ' The image index assumes CreateThumbNail has just appended exactly
+        ' one image at the end of ImageList1.
+        new_item = New ListViewItem(tag.FileName, ImageList1.Images.Count - 1)
+        new_item.Tag = tag
+    End Function
+
+    'Appends one file to the list, unless its type is not supported
+    Private Sub add_file(ByVal filename As String)
+        If check_supported(filename.Substring(filename.LastIndexOf(".") + 1).ToLower) Then
+            ListView1.Items.Add(new_item(filename))
+            ProgressBar1.PerformStep()
+            update_size()
+        Else
+            unsupported_file_count += 1
+        End If
+    End Sub
+
+    'Adds the supported files of a folder, in name order
+    Private Sub dropped_folder(ByVal folder As String)
+        Dim files() As String = IO.Directory.GetFiles(folder)
+        Array.Sort(files)
+        ProgressBar1.Maximum = files.Length
+        For Each filename As String In files
+            add_file(filename)
+        Next
+    End Sub
+
+    'What follows files added to the list
+    Private Sub list_filled()
+        Timer1.Enabled = True
+        ProgressBar1.Value = 0
+        btnSave.Enabled = True
+        btnClear.Enabled = True
+        btnTransferTo.Enabled = True
+        mnuClear.Enabled = True
+        mnuSave.Enabled = True
+        mnuSaveAs.Enabled = True
+        enable_action(ListView1.Items.Count > 0)
+        update_size()
+    End Sub
+
+    Private Sub btnAddFiles_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAddFiles.Click
+        OpenFileDialog1.Filter = filterstring
+        OpenFileDialog1.FileName = ""
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+        ProgressBar1.Maximum = OpenFileDialog1.FileNames.Length
+        unsupported_file_count = 0
+        For Each filename As String In OpenFileDialog1.FileNames
+            If filename.ToLower.EndsWith(".dpf") Then
+                add_images_from_dpf(filename)
+            Else
+                add_file(filename)
+            End If
+        Next
+        If unsupported_file_count > 0 Then
+            MessageBox.Show("Sorry, " & unsupported_file_count.ToString & " file(s) of an unsupported type were not added.", "File type problem!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End If
+        list_filled()
+        lblCount.Text = ListView1.Items.Count
+        list_changed = True
+        background("red")
+    End Sub
+
+    Private Sub btnFolderImport_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFolderImport.Click
+        If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+        dropped_folder(FolderBrowserDialog1.SelectedPath)
+        list_filled()
+        lblCount.Text = ListView1.Items.Count
+        list_changed = True
+        background("red")
+    End Sub
+
+    '"*" for a bookmarked path, for save_file
+    Private Function is_bookmark(ByVal filename As String) As String
+        For Each mark As String In bookmarks
+            If mark = filename Then Return "*"
+        Next
+        Return ""
+    End Function
+
+    'Shows the bookmarked items in bold
+    Private Sub toggle_bookmark()
+        For Each item As ListViewItem In ListView1.Items
+            Dim tag As TagItem = item.Tag
+            If is_bookmark(tag.FolderName & tag.FileName) = "*" Then
+                item.Font = New Font(ListView1.Font, FontStyle.Bold)
+            Else
+                item.Font = New Font(ListView1.Font, FontStyle.Regular)
+            End If
+        Next
+    End Sub
+
+    'Marks the selected items, or unmarks those already marked
+    Private Sub btnAddBookmark_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAddBookmark.Click, mnuAddBkmk.Click
+        For Each item As ListViewItem In ListView1.SelectedItems
+            Dim tag As TagItem = item.Tag
+            Dim filename As String = tag.FolderName & tag.FileName
+            If is_bookmark(filename) = "" Then
+                bookmarks.Add(filename)
+            Else
+                For i As Integer = bookmarks.Count To 1 Step -1
+                    If bookmarks(i) = filename Then bookmarks.Remove(i)
+                Next
+            End If
+        Next
+        toggle_bookmark()
+        list_changed = True
+        background("red")
+    End Sub
+
+    'Selects the next bookmarked item after the selection, wrapping round
+    Private Sub btnBookMarks_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBookMarks.Click
+        Dim start As Integer = -1
+        If ListView1.SelectedIndices.Count > 0 Then start = ListView1.SelectedIndices(0)
+        For n As Integer = 1 To ListView1.Items.Count
+            Dim item As ListViewItem = ListView1.Items((start + n) Mod ListView1.Items.Count)
+            Dim tag As TagItem = item.Tag
+            If is_bookmark(tag.FolderName & tag.FileName) = "*" Then
+                ListView1.SelectedItems.Clear()
+                item.Selected = True
+                item.EnsureVisible()
+                If large_on Then frm2.show_file(tag.FolderName & tag.FileName)
+                Exit For
+            End If
+        Next
+        ListView1.Focus()
+    End Sub
+
+    'Form11 lists what the deletion option covers and deletes it
+    Private Sub clear_destination()
+        Dim frm As New Form11
+        frm.ShowDialog()
+    End Sub
+
+    Private Sub mnuClearDest_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuClearDest.Click
+        If Not IO.Directory.Exists(file_destination) Then
+            MessageBox.Show("Please set the destination!", "Can't find the folder!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+        strFolderName = file_destination
+        foldernamelist = New Collection
+        do_not_delete = False
+        If delete_subfolder Then
+            foldernamelist.Add(strFolderName)
+            For Each subfolder As String In IO.Directory.GetDirectories(strFolderName, "*", SearchOption.AllDirectories)
+                foldernamelist.Add(subfolder)
+            Next
+        End If
+        For Each item As ListViewItem In ListView1.Items
+            If CType(item.Tag, TagItem).FolderName = strFolderName & "\" Then do_not_delete = True
+        Next
+        clear_destination()
+    End Sub
+
+    Private Sub mnuOpenDest_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuOpenDest.Click
+        If file_destination = "" Then
+            MessageBox.Show("No destination has been set. Use Destination | Options to set one.", "No destination")
+        Else
+            Process.Start("explorer.exe", """" & file_destination & """")
+        End If
+    End Sub
+
+    'The main window at its designer place and size, the magnifier and the preview beside it
+    Private Sub reset_layout()
+        Me.Location = New Point(20, 20)
+        Me.ClientSize = New Size(404, 553)
+        If large_on Then frm2.first_place()
+        If dpf_on Then frm3.first_place()
+    End Sub
+
+    Private Sub mnuResetLayout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuResetLayout.Click, btnResetView.Click
+        reset_layout()
+    End Sub
+
+    Private Sub fire_up_fixer(ByVal filename As String)
+        Dim frm As New frmDPFFixer
+        frm.dpf_file = filename
+        frm.Show()
+    End Sub
+
+    Private Sub mnuDPFfix_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuDPFfix.Click
+        OpenFileDialog1.Filter = "DPF files (*.dpf)|*.dpf"
+        OpenFileDialog1.FileName = ""
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then fire_up_fixer(OpenFileDialog1.FileName)
+    End Sub
+
+    Private Sub btnRotate_left_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRotate_left.Click
+        rotate(RotateFlipType.Rotate270FlipNone)
+    End Sub
+
+    Private Sub btnRotate_right_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRotate_right.Click
+        rotate(RotateFlipType.Rotate90FlipNone)
+    End Sub
+
+    'Turns the selected pictures into a "Rotated" copy beside each, or turns such a copy in place
+    Private Sub rotate(ByVal turn As RotateFlipType)
+        For Each item As ListViewItem In ListView1.SelectedItems
+            Dim tag As TagItem = item.Tag
+            Dim dot As Integer = tag.FileName.LastIndexOf(".")
+            Select Case tag.FileName.Substring(dot + 1).ToLower
+                Case "jpg", "jpeg", "bmp", "gif", "tif", "ico", "wmf"
+                    Dim target As String = tag.FolderName & tag.FileName
+                    If Not tag.FileName.Contains("Rotated") Then
+                        target = tag.FolderName & tag.FileName.Substring(0, dot) & "_Rotated" & tag.FileName.Substring(dot)
+                    End If
+                    Dim img As Bitmap = picture_of(tag.FolderName & tag.FileName)
+                    Dim format As Imaging.ImageFormat = img.RawFormat
+                    img.RotateFlip(turn)
+                    Using stream As New FileStream(target, FileMode.Create)
+                        img.Save(stream, format)
+                    End Using
+                    img.Dispose()
+                    item.Tag = New TagItem(target)
+                    item.Text = CType(item.Tag, TagItem).FileName
+                    CreateThumbNail(target)
+                    item.ImageIndex = ImageList1.Images.Count - 1
+                    If large_on Then frm2.show_file(target)
+                    list_changed = True
+                    background("red")
+            End Select
+        Next
+    End Sub
+
+    Private Function selected_file() As String
+        If ListView1.SelectedItems.Count = 0 Then Return ""
+        Dim tag As TagItem = ListView1.SelectedItems(0).Tag
+        Return tag.FolderName & tag.FileName
+    End Function
+
+    Private Sub mnuOpenForEdit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuOpenForEdit.Click
+        If selected_file() <> "" Then Process.Start("mspaint.exe", """" & selected_file() & """")
+    End Sub
+
+    Private Sub mnuOpenWith_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuOpenWith.Click
+        If selected_file() <> "" Then Process.Start("rundll32.exe", "shell32.dll,OpenAs_RunDLL """ & selected_file() & """")
+    End Sub
+
+    Private Sub mnuOpenForMove_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuOpenForMove.Click
+        If selected_file() <> "" Then Process.Start("explorer.exe", "/select,""" & selected_file() & """")
+    End Sub
+
+    Private Sub mnuHelp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuHelp.Click
+        Process.Start("explorer.exe", """" & Application.StartupPath & "\manual.html""")
+    End Sub
+
+    Private Sub mnuAbout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuAbout.Click
+        MessageBox.Show("DPF Manager" & vbCrLf & "Version " & version, "About DPF Manager")
+    End Sub
 
 End Class

@@ -1,0 +1,33 @@
+Imports System.Reflection
+
+''' <summary>
+''' Runs every test of this assembly's Tests module in order and ends with "N passed, N failed".
+''' </summary>
+Module Program
+    <STAThread()> Function Main() As Integer
+        File.Copy(Path.Combine(Application.StartupPath, "shipped.ini"), Path.Combine(Application.StartupPath, "dpfcfg.ini"), True)
+        Environment.SetEnvironmentVariable("STUB_LOG", Path.Combine(Path.GetTempPath(), "dpf_stub.log"))
+        Dim passed, failed As Integer
+        For Each test As MethodInfo In GetType(Tests).GetMethods(BindingFlags.Public Or BindingFlags.Static)
+            If test.DeclaringType IsNot GetType(Tests) Then Continue For
+            Try
+                test.Invoke(Nothing, Nothing)
+                passed += 1
+                Console.WriteLine("PASS " & test.Name)
+            Catch ex As TargetInvocationException
+                failed += 1
+                Console.WriteLine("FAIL " & test.Name & ": " & ex.InnerException.ToString)
+            End Try
+        Next
+        Console.WriteLine(passed & " passed, " & failed & " failed")
+        Return If(failed = 0, 0, 1)
+    End Function
+
+    Public Sub check(ByVal condition As Boolean, ByVal what As String)
+        If Not condition Then Throw New Exception("expected " & what)
+    End Sub
+
+    Public Sub same(ByVal expected As Object, ByVal actual As Object, ByVal what As String)
+        If Not Object.Equals(expected, actual) Then Throw New Exception(what & ": expected <" & CStr(expected) & "> but was <" & CStr(actual) & ">")
+    End Sub
+End Module
