@@ -74,7 +74,7 @@ Partial Public Class frmMain
             ' A name with no dot gives LastIndexOf -1, so the whole path becomes the extension.
             ' This local hides the shared ext field.
             Dim ext As String = strFileName.Substring(strFileName.LastIndexOf(".") + 1).ToLower()
-            Dim dot As Boolean = Strings.Left((strFileName.Substring(strFileName.LastIndexOf("\") + 1).ToLower()), 2) = "._"
+            Dim dot As Boolean = Strings.Left((strFileName.Substring(strFileName.LastIndexOfAny("\/".ToCharArray) + 1).ToLower()), 2) = "._"
             ' Thumbnail caches, shortcuts, ini files, .DS_Store and names starting with "._" do
             ' not make the destination count as non-empty.
             If (strFileName <> "" And ext <> "db" And ext <> "lnk" And ext <> "ini" And ext <> "ds_store" And dot = False) Then

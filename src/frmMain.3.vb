@@ -231,9 +231,8 @@ Partial Public Class frmMain
         If SaveFileDialog1.FileName <> "" Then
             save_file(SaveFileDialog1.FileName)
             dpf_FileList.AddFile(SaveFileDialog1.FileName)
-            ' save_file has just set open_file to this file name, so the index taken from
-            ' SaveFileDialog1.FileName matches open_file.
-            ActiveForm.Text = "DPF Manager - " & open_file.Substring(SaveFileDialog1.FileName.LastIndexOf("\") + 1)
+            ' save_file has just set open_file to this file name.
+            Me.Text = "DPF Manager - " & open_file.Substring(open_file.LastIndexOfAny("\/".ToCharArray) + 1)
         End If
     End Sub
 
@@ -362,7 +361,7 @@ Partial Public Class frmMain
             Me.Cursor = Cursors.Arrow
         End If
         If open_file <> "" Then
-            Me.Text = "DPF Manager - " & open_file.Substring(open_file.LastIndexOf("\") + 1)
+            Me.Text = "DPF Manager - " & open_file.Substring(open_file.LastIndexOfAny("\/".ToCharArray) + 1)
         Else
             Me.Text = "DPF Manager - List not saved"
         End If
@@ -498,7 +497,7 @@ Partial Public Class frmMain
         FileClose(1)
 
         If open_file <> "" Then
-            Me.Text = "DPF Manager - " & open_file.Substring(open_file.LastIndexOf("\") + 1)
+            Me.Text = "DPF Manager - " & open_file.Substring(open_file.LastIndexOfAny("\/".ToCharArray) + 1)
         Else
             Me.Text = "DPF Manager - List not saved"
         End If

@@ -10,6 +10,7 @@ Module Program
         Dim passed, failed As Integer
         For Each test As MethodInfo In GetType(Tests).GetMethods(BindingFlags.Public Or BindingFlags.Static)
             If test.DeclaringType IsNot GetType(Tests) Then Continue For
+            Console.Out.Flush()
             Try
                 test.Invoke(Nothing, Nothing)
                 passed += 1

@@ -38,4 +38,278 @@ Public Module Tests
         same("False", ConfigOpt.GetOption("test_b"), "b")
         same("True", ConfigOpt.GetOption("test_c"), "c, with a value like a's old one")
     End Sub
+    ' --- The list: adding and arranging ---
+
+    'An empty list, every file type allowed, nothing changed
+    Private Sub empty_list()
+        Invoke(window, "clear_list")
+        frmMain.file_extensions = "ixmelix*.*"
+        frmMain.filterstring = "Anything|*.*|DPF files|*.dpf"
+    End Sub
+
+    'Four pictures a to d in the list
+    Private Function four_pictures() As String
+        empty_list()
+        Dim folder As String = new_folder("four")
+        For Each name In {"a", "b", "c", "d"}
+            Invoke(window, "add_file", picture(folder, name & ".jpg", 40, 30))
+        Next
+        Invoke(window, "list_filled")
+        Return folder
+    End Function
+
+    Private Sub select_rows(ByVal ParamArray rows() As Integer)
+        frmMain.lv1.SelectedItems.Clear()
+        For Each row In rows
+            frmMain.lv1.Items(row).Selected = True
+        Next
+    End Sub
+
+    Public Sub add_files_adds_the_chosen_files_and_refuses_an_unsupported_one()
+        empty_list()
+        frmMain.file_extensions = "ixmelixjpgmp4mp3"
+        Dim folder As String = new_folder("add")
+        Dim files() As String = {picture(folder, "beach.jpg", 64, 48), data_file(folder, "film.mp4"), data_file(folder, "song.mp3"), data_file(folder, "notes.txt")}
+        answer(pick_files(files), click("OK"))
+        press("btnAddFiles")
+        same("beach.jpg,film.mp4,song.mp3", list_names(), "list")
+        check(last_text.Contains("1 file(s)"), "the refused file reported: " & last_text)
+        same("3", CType(GetField(window, "lblCount"), Label).Text, "count")
+        check(CType(GetField(window, "btnSave"), Button).Enabled And CType(GetField(window, "btnTransferTo"), Button).Enabled, "Save and Transfer enabled")
+        same(Color.MistyRose, frmMain.lv1.BackColor, "changed colour")
+        check(CType(GetField(window, "btnDelete"), Button).Enabled, "item buttons enabled")
+        same(130 + 2 + 2, frmMain.list_size, "list size: a picture by unit size, the others by their size")
+    End Sub
+
+    Public Sub folder_import_adds_the_supported_files_in_name_order()
+        empty_list()
+        frmMain.file_extensions = "ixmelixjpgmp3"
+        Dim folder As String = new_folder("import")
+        picture(folder, "b.jpg", 40, 30)
+        picture(folder, "a.jpg", 40, 30)
+        data_file(folder, "notes.txt")
+        data_file(folder, "c.mp3")
+        answer(pick_folder(folder))
+        press("btnFolderImport")
+        same("a.jpg,b.jpg,c.mp3", list_names(), "list")
+        same(0, unanswered(), "no message")
+        same("3", CType(GetField(window, "lblCount"), Label).Text, "count")
+    End Sub
+
+    Public Sub dropping_files_and_a_folder_adds_them()
+        empty_list()
+        Dim folder As String = new_folder("drop")
+        Dim inner As String = new_folder("dropped_folder")
+        picture(inner, "x.jpg", 40, 30)
+        Dim data As New DataObject(DataFormats.FileDrop, New String() {picture(folder, "p.jpg", 40, 30), inner})
+        Dim e As New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+        Invoke(window, "ListView1_DragOver", frmMain.lv1, e)
+        Invoke(window, "ListView1_DragDrop", frmMain.lv1, e)
+        same("x.jpg,p.jpg", list_names(), "the folder's files, then the dropped file")
+        check(CType(GetField(window, "btnClear"), Button).Enabled, "Clear enabled")
+    End Sub
+
+    Public Sub up_down_top_and_bottom_move_the_selection()
+        four_pictures()
+        select_rows(2)
+        press("btnUp")
+        same("a.jpg,c.jpg,b.jpg,d.jpg", list_names(), "up")
+        press("btnBottom")
+        same("a.jpg,b.jpg,d.jpg,c.jpg", list_names(), "bottom")
+        select_rows(1, 2)
+        press("btnDown")
+        same("a.jpg,c.jpg,b.jpg,d.jpg", list_names(), "down keeps a block in order")
+        press("btnTop")
+        same("b.jpg,d.jpg,a.jpg,c.jpg", list_names(), "top")
+    End Sub
+
+    Public Sub shift_keys_move_and_plain_keys_select()
+        four_pictures()
+        select_rows(3)
+        Invoke(window, "ListView1_KeyDown", frmMain.lv1, New KeyEventArgs(Keys.Home Or Keys.Shift))
+        same("d.jpg,a.jpg,b.jpg,c.jpg", list_names(), "Shift+Home")
+        Invoke(window, "ListView1_KeyDown", frmMain.lv1, New KeyEventArgs(Keys.Down Or Keys.Shift))
+        same("a.jpg,d.jpg,b.jpg,c.jpg", list_names(), "Shift+Down")
+        Invoke(window, "ListView1_KeyDown", frmMain.lv1, New KeyEventArgs(Keys.End))
+        same(3, frmMain.lv1.SelectedIndices(0), "End selects the last row")
+        Invoke(window, "ListView1_KeyDown", frmMain.lv1, New KeyEventArgs(Keys.Up))
+        same(2, frmMain.lv1.SelectedIndices(0), "Up")
+    End Sub
+
+    Public Sub delete_asks_first_for_several_rows_and_clear_empties_the_list()
+        four_pictures()
+        select_rows(0, 1)
+        answer(click("No"))
+        press("btnDelete")
+        same(4, frmMain.lv1.Items.Count, "nothing deleted on No")
+        answer(click("Yes"))
+        press("btnDelete")
+        same("c.jpg,d.jpg", list_names(), "deleted on Yes")
+        same(260, frmMain.list_size, "list size follows")
+        select_rows(0)
+        Invoke(window, "ListView1_KeyDown", frmMain.lv1, New KeyEventArgs(Keys.Delete))
+        same("d.jpg", list_names(), "Delete key, one row without asking")
+        answer(click("Yes"))
+        press("btnClear")
+        same(0, frmMain.lv1.Items.Count, "cleared")
+        same(Color.LightYellow, frmMain.lv1.BackColor, "empty colour")
+        check(Not CType(GetField(window, "btnDelete"), Button).Enabled, "item buttons disabled")
+    End Sub
+
+    Public Sub thumbnail_size_redraws_the_list()
+        four_pictures()
+        press("mnuthmblge")
+        same(New Size(108, 72), CType(GetField(window, "ImageList1"), ImageList).ImageSize, "large")
+        same("a.jpg,b.jpg,c.jpg,d.jpg", list_names(), "same list")
+        same(4, CType(GetField(window, "ImageList1"), ImageList).Images.Count, "a thumbnail each")
+        press("mnuthmbmed")
+    End Sub
+
+    Public Sub font_size_is_set_checked_and_kept()
+        press("mnuLargeFont")
+        same(11.25!, window.Font.Size, "large font")
+        check(CType(GetField(window, "mnuLargeFont"), MenuItem).Checked And Not CType(GetField(window, "mnuSmallFont"), MenuItem).Checked, "only Large checked")
+        restart()
+        same(11.25!, window.Font.Size, "kept after a new start")
+        press("mnuSmallFont")
+    End Sub
+
+    Public Sub supported_types_follow_the_destination_options()
+        frmMain.file_extensions = "ixmelixjpgbmp"
+        check(Invoke(window, "check_supported", "bmp"), "bmp allowed")
+        check(Not Invoke(window, "check_supported", "txt"), "txt refused")
+        frmMain.file_extensions = "ixmelix*.*"
+        check(Invoke(window, "check_supported", "txt"), "anything allowed")
+    End Sub
+
+    Public Sub size_label_shows_the_share_of_the_destination()
+        frmMain.list_size = 3072
+        frmMain.dest_size = 2048
+        Invoke(window, "update_size")
+        same("(3Mb Exported/150%)", frmMain.sizelabel.Text, "over the destination's size")
+        same(Color.Red, frmMain.sizelabel.ForeColor, "red past 100%")
+        frmMain.list_size = 512
+        frmMain.dest_size = 0
+        Invoke(window, "update_size")
+        same("(512kB Exported)", frmMain.sizelabel.Text, "no destination size")
+        same(Color.Black, frmMain.sizelabel.ForeColor, "black")
+    End Sub
+    ' --- Lists: save, open, recent files, bookmarks ---
+
+    Private Function bold(ByVal row As Integer) As Boolean
+        Return frmMain.lv1.Items(row).Font.Bold
+    End Function
+
+    Public Sub save_as_writes_the_list_with_its_device_and_bookmarks()
+        Dim folder As String = four_pictures()
+        select_rows(1)
+        press("btnAddBookmark")
+        Dim dpf As String = Path.Combine(folder, "list.dpf")
+        answer(pick_files(dpf))
+        press("mnuSaveAs")
+        Dim lines() As String = File.ReadAllLines(dpf)
+        same("3,0,Standard 800x600", lines(0), "header")
+        same(Path.Combine(folder, "a.jpg"), lines(1).Replace("\", "/"), "first entry")
+        same(Path.Combine(folder, "b.jpg") & "*", lines(2).Replace("\", "/"), "bookmarked entry")
+        same("DPF Manager - list.dpf", window.Text, "title")
+        same(Color.Honeydew, frmMain.lv1.BackColor, "saved colour")
+    End Sub
+
+    Public Sub open_reads_a_list_back_with_its_bookmarks_and_offers_to_add()
+        Dim folder As String = four_pictures()
+        select_rows(3)
+        press("btnAddBookmark")
+        Dim dpf As String = Path.Combine(folder, "list.dpf")
+        Invoke(window, "save_file", dpf)
+        empty_list()
+        answer(pick_files(dpf))
+        press("btnOpen")
+        same("a.jpg,b.jpg,c.jpg,d.jpg", list_names(), "opened")
+        check(bold(3) And Not bold(2), "the bookmark shown")
+        same("DPF Manager - list.dpf", window.Text, "title")
+        answer(pick_files(dpf), click("Yes"))
+        press("mnuOpen")
+        same(8, frmMain.lv1.Items.Count, "added to the current list")
+    End Sub
+
+    Public Sub a_list_saved_for_another_device_offers_to_switch()
+        empty_list()
+        ConfigOpt.SetOption("no_devices", "2")
+        ConfigOpt.SetOption("device1", "Other frame%5%640%480%False%True%20%ixmelixjpg%Selected types (*.jpg)|*.jpg|DPF files|*.dpf%0,%True%False%2%32768%100%")
+        Dim folder As String = new_folder("device")
+        Dim dpf As String = Path.Combine(folder, "other.dpf")
+        File.WriteAllLines(dpf, {"0,1,Other frame", picture(folder, "a.jpg", 40, 30)})
+        answer(pick_files(dpf), click("Yes"))
+        press("btnOpen")
+        same(640, frmMain.exp_width, "width")
+        same(480, frmMain.exp_height, "height")
+        check(frmMain.use_batch And Not frmMain.use_borders And frmMain.delete_subfolder, "batches, borders, deletion")
+        same(20, frmMain.batch_size, "batch size")
+        same("ixmelixjpg", frmMain.file_extensions, "file types")
+        same(32768, frmMain.dest_size, "destination size")
+        same(1, frmMain.current_device, "current device")
+        same("1", ConfigOpt.GetOption("current_device"), "stored device")
+        same("Other frame", ConfigOpt.GetOption("current_devicename"), "stored device name")
+        check(frmMain.mnucleardestination.Enabled, "Clear Destination enabled")
+        Invoke(window, "load_new_device", 0, "Standard 800x600")
+        ConfigOpt.SetOption("no_devices", "1")
+    End Sub
+
+    Public Sub old_headers_and_missing_files_are_reported()
+        empty_list()
+        Dim folder As String = new_folder("old")
+        Dim dpf As String = Path.Combine(folder, "old.dpf")
+        File.WriteAllLines(dpf, {"1,0,800,600", picture(folder, "a.jpg", 40, 30), Path.Combine(folder, "gone.jpg")})
+        answer(click("OK"), click("No"))
+        Invoke(window, "LoadFile", dpf)
+        check(last_text.Contains("1 missing files"), "missing file reported: " & last_text)
+        same(1, frmMain.missing_file_count, "missing count")
+        same("a.jpg", list_names(), "the present file listed")
+        same(0, unanswered(), "old version reported")
+        Invoke(window, "load_new_device", 0, "Standard 800x600")
+    End Sub
+
+    Public Sub recent_files_open_from_the_file_menu()
+        Dim folder As String = four_pictures()
+        Dim dpf As String = Path.Combine(folder, "recent.dpf")
+        answer(pick_files(dpf))
+        press("mnuSaveAs")
+        restart()
+        Dim recent As MenuItem = CType(GetField(window, "mnuFile"), MenuItem).MenuItems(10)
+        same("&1 " & dpf, recent.Text.Replace("\", "/"), "top of the recent list after a new start")
+        recent.PerformClick()
+        same("a.jpg,b.jpg,c.jpg,d.jpg", list_names(), "opened from the menu")
+        File.Delete(dpf)
+        answer(click("OK"))
+        CType(GetField(window, "mnuFile"), MenuItem).MenuItems(10).PerformClick()
+        check(last_text.Contains("isn't there anymore"), "a gone file reported: " & last_text)
+    End Sub
+
+    Public Sub bookmarks_mark_unmark_and_go_round()
+        four_pictures()
+        select_rows(1)
+        press("btnAddBookmark")
+        select_rows(3)
+        CType(GetField(window, "mnuAddBkmk"), ToolStripMenuItem).PerformClick()
+        check(bold(1) And bold(3) And Not bold(0), "marked in bold")
+        select_rows(2)
+        press("btnBookMarks")
+        same(3, frmMain.lv1.SelectedIndices(0), "next bookmark")
+        press("btnBookMarks")
+        same(1, frmMain.lv1.SelectedIndices(0), "wraps round")
+        press("btnAddBookmark")
+        check(Not bold(1), "unmarked")
+        same("", Invoke(window, "is_bookmark", Path.Combine(frmMain.lv1.Items(1).Tag.FolderName, "b.jpg")), "no mark")
+    End Sub
+
+    Public Sub closing_with_changes_offers_to_save()
+        Dim folder As String = four_pictures()
+        Dim dpf As String = Path.Combine(folder, "on_exit.dpf")
+        select_rows(1)
+        press("btnUp")
+        answer(click("Yes"), pick_files(dpf))
+        Invoke(window, "mnuExit_Click", Nothing, EventArgs.Empty)
+        check(File.Exists(dpf), "saved on exit")
+        restart()
+    End Sub
 End Module
