@@ -48,6 +48,8 @@ Public Class frmDPFPreview
     Private Sub frmDPFPreview_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         frmMain.dpf_on = False
         paused = False
-        CType(frmMain.lv1.FindForm(), frmMain).mnuShow_dpf.Checked = False
+        'The main window is gone when the program ends
+        Dim main As frmMain = frmMain.lv1.FindForm()
+        If main IsNot Nothing Then main.mnuShow_dpf.Checked = False
     End Sub
 End Class

@@ -37,6 +37,8 @@ Public Class frmMagnifier
 
     Private Sub frmMagnifier_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
         frmMain.large_on = False
-        CType(frmMain.lv1.FindForm(), frmMain).mnuShow_magnifier.Checked = False
+        'The main window is gone when the program ends
+        Dim main As frmMain = frmMain.lv1.FindForm()
+        If main IsNot Nothing Then main.mnuShow_magnifier.Checked = False
     End Sub
 End Class

@@ -312,4 +312,120 @@ Public Module Tests
         check(File.Exists(dpf), "saved on exit")
         restart()
     End Sub
+    ' --- Magnifier, films and music, DPF preview ---
+
+    Private Function open_form(Of T As Form)() As T
+        For Each frm As Form In Application.OpenForms
+            If TypeOf frm Is T Then Return frm
+        Next
+        Return Nothing
+    End Function
+
+    Private Function stub_log() As String
+        Dim log As String = Environment.GetEnvironmentVariable("STUB_LOG")
+        pump(500)
+        If File.Exists(log) Then Return File.ReadAllText(log)
+        Return ""
+    End Function
+
+    Public Sub magnifier_opens_follows_the_selection_and_closes()
+        four_pictures()
+        select_rows(1)
+        press("btnMagnify")
+        Dim magnifier As frmMagnifier = open_form(Of frmMagnifier)()
+        check(magnifier IsNot Nothing And frmMain.large_on, "magnifier open")
+        check(CType(GetField(window, "mnuShow_magnifier"), MenuItem).Checked, "menu checked")
+        Dim shown As Image = frmMagnifier.pbox.Image
+        check(shown IsNot Nothing, "picture shown")
+        select_rows(2)
+        Invoke(window, "ListView1_Click", frmMain.lv1, EventArgs.Empty)
+        check(frmMagnifier.pbox.Image IsNot shown, "follows a click")
+        magnifier.Close()
+        pump()
+        check(Not frmMain.large_on And Not CType(GetField(window, "mnuShow_magnifier"), MenuItem).Checked, "closed by its close box")
+        Invoke(window, "ListView1_DoubleClick", frmMain.lv1, EventArgs.Empty)
+        check(open_form(Of frmMagnifier)() IsNot Nothing, "a double click opens it")
+        press("btnMagnify")
+        check(open_form(Of frmMagnifier)() Is Nothing And Not frmMain.large_on, "the button closes it")
+        check(Not CType(GetField(window, "mnuShow_magnifier"), MenuItem).Checked, "menu unchecked")
+    End Sub
+
+    Public Sub magnifier_and_preview_come_back_at_the_next_start()
+        four_pictures()
+        press("mnuShow_magnifier")
+        press("mnuShow_dpf")
+        Dim magnifier As frmMagnifier = open_form(Of frmMagnifier)()
+        magnifier.Bounds = New Rectangle(500, 100, 300, 250)
+        open_form(Of frmDPFPreview)().Location = New Point(520, 500)
+        pump()
+        Dim size As Size = magnifier.Size
+        restart()
+        magnifier = open_form(Of frmMagnifier)()
+        check(magnifier IsNot Nothing And frmMain.large_on, "magnifier open at start")
+        same(size, magnifier.Size, "magnifier size")
+        same(New Point(500, 100), magnifier.Location, "magnifier place")
+        check(open_form(Of frmDPFPreview)() IsNot Nothing And frmMain.dpf_on, "preview open at start")
+        same(New Point(520, 500), open_form(Of frmDPFPreview)().Location, "preview place")
+        main_layout_reset()
+        press("mnuShow_magnifier")
+        press("mnuShow_dpf")
+        check(Not frmMain.large_on And Not frmMain.dpf_on, "both closed from the View menu")
+    End Sub
+
+    'Alt+R: the main window back at its place, the open windows beside it
+    Private Sub main_layout_reset()
+        window.Location = New Point(300, 300)
+        Invoke(window, "ListView1_KeyDown", frmMain.lv1, New KeyEventArgs(Keys.R Or Keys.Alt))
+        pump()
+        same(New Point(20, 20), window.Location, "main window place")
+        For Each beside As Form In {open_form(Of frmMagnifier)(), open_form(Of frmDPFPreview)()}
+            check(beside.Left >= window.Right And beside.Left < window.Right + 20, beside.Text & " beside it")
+        Next
+    End Sub
+
+    Public Sub films_and_music_go_to_the_chosen_player()
+        Dim folder As String = new_folder("media")
+        Dim film As String = data_file(folder, "film.mp4")
+        press("mnuWMP")
+        same("True", ConfigOpt.GetOption("use_wmp"), "choice kept")
+        Dim magnifier As New frmMagnifier
+        magnifier.show_file(film)
+        Dim first As Process = frmMagnifier.myprocess
+        check(first IsNot Nothing AndAlso Not first.HasExited, "the player runs")
+        check(stub_log().Contains("film.mp4"), "the player was given the film")
+        magnifier.show_file(data_file(folder, "song.mp3"))
+        pump()
+        check(first.HasExited And Not frmMagnifier.myprocess.HasExited, "the one before ended")
+        frmMagnifier.myprocess.Kill()
+        press("mnuPreview")
+        check(Not CType(GetField(window, "mnuWMP"), MenuItem).Checked, "one choice checked")
+        frmMagnifier.pbox.Image = Nothing
+        magnifier.show_file(film)
+        check(frmMagnifier.pbox.Image IsNot Nothing, "placeholder shown")
+        magnifier.Dispose()
+    End Sub
+
+    Public Sub dpf_preview_shows_the_list_in_a_loop_and_pauses()
+        four_pictures()
+        press("btndpf")
+        Dim preview As frmDPFPreview = open_form(Of frmDPFPreview)()
+        check(preview IsNot Nothing And frmMain.dpf_on, "preview open")
+        same(New Size(320, 240), frmDPFPreview.dpfpbox.Size, "4:3 like 800x600")
+        check(CType(GetField(window, "mnuShow_dpf"), MenuItem).Checked, "menu checked")
+        frmMain.pic_index = 3
+        Invoke(window, "Timer1_Elapsed", Nothing, Nothing)
+        check(frmDPFPreview.dpfpbox.Image IsNot Nothing, "a picture shown")
+        same(0, frmMain.pic_index, "loops round")
+        find(Of Button)(preview, Function(b) b.Text = "Pause").PerformClick()
+        check(frmDPFPreview.paused And Not frmMain.dpf_on, "paused")
+        Invoke(window, "Timer1_Elapsed", Nothing, Nothing)
+        same(0, frmMain.pic_index, "stands still")
+        find(Of Button)(preview, Function(b) b.Name = "btnPause").PerformClick()
+        check(frmMain.dpf_on, "goes on")
+        find(Of NumericUpDown)(preview, Function(n) True).Value = 5
+        same(5000, frmDPFPreview.speed, "speed")
+        preview.Close()
+        pump()
+        check(Not frmMain.dpf_on And Not CType(GetField(window, "mnuShow_dpf"), MenuItem).Checked, "closed")
+    End Sub
 End Module
