@@ -14,6 +14,12 @@ Public Class Form13
         Me.Close()
     End Sub
 
+    'Form5 keeps this window to show again; under Mono a kept window that still has an owner
+    'makes the finalizer fail when the program ends
+    Private Sub Form13_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        Me.Owner = Nothing
+    End Sub
+
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub

@@ -228,6 +228,7 @@ Partial Public Class frmMain
             ProgressBar1.Maximum = ListView1.Items.Count
             frm.ShowDialog()
             frm.BringToFront()
+            frm.Dispose()
             ProgressBar1.Value = 0
             Me.Cursor = Cursors.Arrow
         End If

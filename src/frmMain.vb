@@ -1120,8 +1120,9 @@ Partial Public Class frmMain
 
     'Form11 lists what the deletion option covers and deletes it
     Private Sub clear_destination()
-        Dim frm As New Form11
-        frm.ShowDialog()
+        Using frm As New Form11
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub mnuClearDest_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuClearDest.Click

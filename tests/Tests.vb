@@ -428,4 +428,101 @@ Public Module Tests
         pump()
         check(Not frmMain.dpf_on And Not CType(GetField(window, "mnuShow_dpf"), MenuItem).Checked, "closed")
     End Sub
+    ' --- Destination | Options: file types and devices ---
+
+    'Clicks a button later, from the window's own queue, so that what it opens can be answered
+    Private Sub click_later(ByVal frm As Form, ByVal name As String)
+        Dim button As Button = find(Of Button)(frm, Function(b) b.Name = name)
+        frm.BeginInvoke(New MethodInvoker(AddressOf button.PerformClick))
+    End Sub
+
+    Public Sub options_ok_hands_every_setting_to_the_main_window_and_keeps_it()
+        empty_list()
+        Dim folder As String = new_folder("destination")
+        answer(Sub(options)
+                   CType(GetField(options, "cbxSize"), ComboBox).SelectedIndex = 5
+                   CType(GetField(options, "chkPrefix"), CheckBox).Checked = True
+                   CType(GetField(options, "nudPrefix"), NumericUpDown).Value = 7
+                   CType(GetField(options, "chkBatch"), CheckBox).Checked = True
+                   CType(GetField(options, "nudBatch"), NumericUpDown).Value = 20
+                   CType(GetField(options, "chkDeleteFiles"), CheckBox).Checked = True
+                   CType(GetField(options, "cbxDest_Size"), ComboBox).SelectedIndex = 2
+                   Dim types As CheckedListBox = GetField(options, "CheckedListBox1")
+                   types.SetItemChecked(types.Items.Count - 1, False)
+                   types.SetItemChecked(0, True)
+                   types.SelectedIndex = 0
+                   click_later(options, "btnChange")
+               End Sub, pick_folder(folder), click("OK"))
+        press("mnuSetDest")
+        same(640, frmMain.exp_width, "width")
+        same(480, frmMain.exp_height, "height")
+        check(frmMain.use_prefix And frmMain.use_batch And frmMain.delete_files, "prefix, batches, deleting files")
+        same(7, frmMain.prefix_number, "prefix number")
+        same(20, frmMain.batch_size, "batch size")
+        same(32768, frmMain.dest_size, "destination size")
+        same(folder, frmMain.file_destination, "destination")
+        same("ixmelixjpg", frmMain.file_extensions, "supported types")
+        same("Selected types (*.jpg)|*.jpg|DPF files|*.dpf", frmMain.filterstring, "Add Files filter")
+        check(frmMain.mnucleardestination.Enabled, "Clear Destination enabled")
+        restart()
+        same(640, frmMain.exp_width, "width after a new start")
+        same(folder, frmMain.file_destination, "destination after a new start")
+        same("ixmelixjpg", frmMain.file_extensions, "types after a new start")
+        check(frmMain.mnucleardestination.Enabled, "Clear Destination after a new start")
+        answer(Sub(options)
+                   CType(GetField(options, "cbxSize"), ComboBox).SelectedIndex = 11
+                   find(Of Button)(options, Function(b) b.Name = "btnCancel").PerformClick()
+               End Sub)
+        press("mnuSetDest")
+        same(640, frmMain.exp_width, "Cancel changes nothing")
+    End Sub
+
+    Public Sub file_types_are_added_and_removed_but_anything_stays()
+        Dim added, removed As String
+        Dim refused As New List(Of String)
+        Dim edit As frmEditFileList = Nothing
+        answer(Sub(options)
+                   find(Of Button)(options, Function(b) b.Name = "btnEdit").PerformClick()
+                   edit = open_form(Of frmEditFileList)()
+                   find(Of TextBox)(edit, Function(t) t.Name = "txtExtension").Text = "png"
+                   find(Of TextBox)(edit, Function(t) t.Name = "txtDescription").Text = "PNG picture"
+                   find(Of Button)(edit, Function(b) b.Text = "Add").PerformClick()
+                   Dim types As CheckedListBox = GetField(options, "CheckedListBox1")
+                   added = types.Items(types.Items.Count - 2) & "|" & types.Items(types.Items.Count - 1) & "|" & CType(GetField(edit, "ListBox1"), ListBox).Items.Count & "=" & types.Items.Count
+                   CType(GetField(edit, "ListBox1"), ListBox).SelectedIndex = CType(GetField(edit, "ListBox1"), ListBox).Items.Count - 1
+                   click_later(edit, "btnRemove")
+               End Sub, click("OK"), Sub(options)
+                                         refused.Add(last_text)
+                                         click_later(edit, "btnAdd")
+                                     End Sub, click("OK"), Sub(options)
+                                                               refused.Add(last_text)
+                                                               CType(GetField(edit, "ListBox1"), ListBox).SelectedIndex = CType(GetField(edit, "ListBox1"), ListBox).Items.Count - 2
+                                                               find(Of Button)(edit, Function(b) b.Text = "Remove").PerformClick()
+                                                               Dim types As CheckedListBox = GetField(options, "CheckedListBox1")
+                                                               removed = types.Items(types.Items.Count - 2)
+                                                               find(Of Button)(options, Function(b) b.Name = "btnCancel").PerformClick()
+                                                           End Sub)
+        press("mnuSetDest")
+        same("(*.png) - PNG picture|(*.*) - Anything|14=14", added, "added before Anything, and shown")
+        check(refused(0).Contains("can't be removed"), "Anything kept: " & refused(0))
+        check(refused(1).Contains("extension"), "empty extension refused: " & refused(1))
+        same("(*.ra) - Real Audio Files", removed, "removed")
+    End Sub
+
+    Public Sub new_device_is_named_added_and_made_current()
+        answer(Sub(options) click_later(options, "btnNew"),
+               Sub(naming) click_later(naming, "btnOK"),
+               click("OK"),
+               Sub(naming)
+                   find(Of TextBox)(naming, Function(t) True).Text = "Kitchen frame"
+                   find(Of Button)(naming, Function(b) b.Text = "OK").PerformClick()
+               End Sub,
+               click("OK"))
+        press("mnuSetDest")
+        same("Kitchen frame", frmMain.current_devicename, "new device current")
+        same("2", ConfigOpt.GetOption("no_devices"), "devices")
+        check(ConfigOpt.GetOption("device1").StartsWith("Kitchen frame%"), "device record saved")
+        check(last_text.Contains("Options") Or last_text.Contains("Destination"), "the options window's OK closed it")
+        Invoke(window, "load_new_device", 0, "Standard 800x600")
+    End Sub
 End Module
