@@ -4,7 +4,7 @@ Imports System.Reflection
 ''' Runs every test of this assembly's Tests module in order and ends with "N passed, N failed".
 ''' </summary>
 Module Program
-    <STAThread()> Function Main() As Integer
+    <STAThread()> Sub Main()
         File.Copy(Path.Combine(Application.StartupPath, "shipped.ini"), Path.Combine(Application.StartupPath, "dpfcfg.ini"), True)
         Environment.SetEnvironmentVariable("STUB_LOG", Path.Combine(Path.GetTempPath(), "dpf_stub.log"))
         Dim passed, failed As Integer
@@ -21,8 +21,14 @@ Module Program
             End Try
         Next
         Console.WriteLine(passed & " passed, " & failed & " failed")
-        Return If(failed = 0, 0, 1)
-    End Function
+        close_all()
+        Console.Out.Flush()
+        'Ends at once: at shutdown Mono's finalizers fail on the spent dialogs of closed windows
+        _exit(If(failed = 0, 0, 1))
+    End Sub
+
+    <Runtime.InteropServices.DllImport("libc")> Private Sub _exit(ByVal status As Integer)
+    End Sub
 
     Public Sub check(ByVal condition As Boolean, ByVal what As String)
         If Not condition Then Throw New Exception("expected " & what)
