@@ -11,6 +11,7 @@ Module Program
         For Each test As MethodInfo In GetType(Tests).GetMethods(BindingFlags.Public Or BindingFlags.Static)
             If test.DeclaringType IsNot GetType(Tests) Then Continue For
             Console.Out.Flush()
+            forget_answers()
             Try
                 test.Invoke(Nothing, Nothing)
                 passed += 1

@@ -525,4 +525,126 @@ Public Module Tests
         check(last_text.Contains("Options") Or last_text.Contains("Destination"), "the options window's OK closed it")
         Invoke(window, "load_new_device", 0, "Standard 800x600")
     End Sub
+    ' --- Export to the destination ---
+
+    Private report As String
+
+    'A list of two pictures, a film and music, and an empty destination with these options
+    Private Function export_setup(ByVal width As Integer, ByVal height As Integer, ByVal borders As Boolean, ByVal prefix As Boolean, ByVal batch As Integer) As String
+        empty_list()
+        Dim folder As String = new_folder("source")
+        For Each filename In {picture(folder, "wide.jpg", 1000, 500), picture(folder, "tall.jpg", 300, 600), data_file(folder, "film.mp4"), data_file(folder, "song.mp3")}
+            Invoke(window, "add_file", filename)
+        Next
+        Invoke(window, "list_filled")
+        frmMain.file_destination = new_folder("frame")
+        frmMain.exp_width = width
+        frmMain.exp_height = height
+        frmMain.use_borders = borders
+        frmMain.use_prefix = prefix
+        frmMain.prefix_number = 1
+        frmMain.use_batch = batch > 0
+        frmMain.batch_size = batch
+        frmMain.delete_files = False
+        frmMain.delete_subfolder = False
+        Return frmMain.file_destination
+    End Function
+
+    'Transfer, keeping the export report's lines
+    Private Sub export(ByVal ParamArray before() As Action(Of Form))
+        report = Nothing
+        answer(before)
+        answer(Sub(frm)
+                   report = all_text(frm)
+                   click("Close")(frm)
+               End Sub)
+        press("btnTransferTo")
+    End Sub
+
+    Public Sub export_fits_pictures_in_borders_numbers_them_and_reports()
+        Dim dest As String = export_setup(800, 600, True, True, 0)
+        File.Delete(Path.Combine(Path.GetTempPath(), "dpftest", frmMain.lv1.Items(3).Tag.FolderName.TrimEnd("\"c), "song.mp3"))
+        export()
+        same(New Size(800, 600), picture_size(Path.Combine(dest, "0001_wide.jpg")), "wide picture in borders")
+        same(New Size(800, 600), picture_size(Path.Combine(dest, "0002_tall.jpg")), "tall picture in borders")
+        check(File.Exists(Path.Combine(dest, "0003_film.mp4")), "film copied")
+        check(report.Contains("(800x400)") And report.Contains("(300x600)"), "sizes reported: " & report)
+        check(report.Contains("failed") And report.Contains("3 of 4 items exported"), "the gone file reported as failed, the rest exported")
+        same(0, CType(GetField(window, "ProgressBar1"), ProgressBar).Value, "progress reset")
+    End Sub
+
+    Public Sub export_without_borders_fits_the_picture_in_batches()
+        Dim dest As String = export_setup(800, 600, False, False, 3)
+        export()
+        same(New Size(800, 400), picture_size(Path.Combine(dest, "Batch 1", "wide.jpg")), "fitted, no borders")
+        check(File.Exists(Path.Combine(dest, "Batch 1", "film.mp4")), "third item in the first batch")
+        check(File.Exists(Path.Combine(dest, "Batch 2", "song.mp3")), "fourth item in the second batch")
+        same(3, Directory.GetFiles(Path.Combine(dest, "Batch 1")).Length, "batch size")
+    End Sub
+
+    Public Sub export_at_original_size_copies_pictures()
+        Dim dest As String = export_setup(0, 0, True, False, 0)
+        export()
+        same(New Size(1000, 500), picture_size(Path.Combine(dest, "wide.jpg")), "unchanged")
+        check(report.Contains("4 of 4"), "total")
+    End Sub
+
+    Public Sub export_clears_the_destination_as_the_deletion_option_says()
+        Dim dest As String = export_setup(800, 600, True, True, 0)
+        picture(dest, "old.jpg", 10, 10)
+        Directory.CreateDirectory(Path.Combine(dest, "sub"))
+        picture(Path.Combine(dest, "sub"), "keep.jpg", 10, 10)
+        frmMain.delete_files = True
+        Dim warning As String = ""
+        export(Sub(frm)
+                   warning = all_text(frm)
+                   click("Delete everything above")(frm)
+               End Sub)
+        check(warning.Contains("old.jpg"), "old file listed: " & warning)
+        check(Not File.Exists(Path.Combine(dest, "old.jpg")) And File.Exists(Path.Combine(dest, "sub", "keep.jpg")), "files deleted, sub-folder kept")
+        check(File.Exists(Path.Combine(dest, "0001_wide.jpg")), "then exported")
+        frmMain.delete_files = False
+        frmMain.delete_subfolder = True
+        export(click("Delete everything above"))
+        check(Not Directory.Exists(Path.Combine(dest, "sub")), "sub-folder deleted")
+        check(File.Exists(Path.Combine(dest, "0001_wide.jpg")), "exported again")
+        frmMain.delete_subfolder = False
+    End Sub
+
+    Public Sub export_warns_about_files_taken_from_the_destination()
+        Dim dest As String = export_setup(800, 600, True, False, 0)
+        Invoke(window, "add_file", picture(dest, "in_frame.jpg", 40, 30))
+        export(click("Yes"), click("OK"))
+        check(last_text.Contains("Source and destination file conflict"), "conflict reported: " & last_text)
+        same(Nothing, report, "no export")
+        same(1, Directory.GetFiles(dest).Length, "destination untouched")
+    End Sub
+
+    Public Sub export_to_a_vanished_destination_opens_the_options()
+        export_setup(800, 600, True, False, 0)
+        frmMain.file_destination = Path.Combine(Path.GetTempPath(), "dpftest", "no_such_folder")
+        answer(click("OK"))
+        press("btnTransferTo")
+        check(last_text.Contains("disappeared"), "reported: " & last_text)
+        Dim options As Form5 = open_form(Of Form5)()
+        check(options IsNot Nothing, "options shown")
+        options.Close()
+    End Sub
+
+    Public Sub destination_menu_opens_and_clears_it()
+        Dim dest As String = export_setup(800, 600, True, False, 0)
+        press("mnuOpenDest")
+        check(stub_log().Contains("explorer.exe " & dest), "Explorer shows the destination")
+        picture(dest, "old.jpg", 10, 10)
+        frmMain.delete_files = True
+        frmMain.mnucleardestination.Enabled = True
+        answer(click("Delete everything above"))
+        press("mnuClearDest")
+        check(Not File.Exists(Path.Combine(dest, "old.jpg")), "cleared")
+        frmMain.file_destination = ""
+        answer(click("OK"))
+        press("mnuOpenDest")
+        check(last_text.Contains("No destination"), "none set reported")
+        frmMain.delete_files = False
+    End Sub
 End Module
