@@ -40,7 +40,11 @@ Public Class frmDPFFixer
             If Not File.Exists(filename) Then
                 filename = filename.Substring(filename.LastIndexOfAny(New Char() {"\"c, "/"c}) + 1)
                 Dim found() As String = Directory.GetFiles(FolderBrowserDialog1.SelectedPath, filename, SearchOption.AllDirectories)
-                If found.Length > 0 Then entries(i) = found(0) & entries(i).Substring(path_of(entries(i)).Length)
+                If found.Length > 0 Then
+                    'Written as the main window writes its paths, the mark kept
+                    Dim tag As New TagItem(found(0))
+                    entries(i) = tag.FolderName & tag.FileName & entries(i).Substring(path_of(entries(i)).Length)
+                End If
             End If
         Next
         show_missing()

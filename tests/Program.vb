@@ -7,6 +7,7 @@ Module Program
     <STAThread()> Sub Main()
         File.Copy(Path.Combine(Application.StartupPath, "shipped.ini"), Path.Combine(Application.StartupPath, "dpfcfg.ini"), True)
         Environment.SetEnvironmentVariable("STUB_LOG", Path.Combine(Path.GetTempPath(), "dpf_stub.log"))
+        File.Delete(Environment.GetEnvironmentVariable("STUB_LOG"))
         Dim passed, failed As Integer
         For Each test As MethodInfo In GetType(Tests).GetMethods(BindingFlags.Public Or BindingFlags.Static)
             If test.DeclaringType IsNot GetType(Tests) Then Continue For

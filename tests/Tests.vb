@@ -647,4 +647,84 @@ Public Module Tests
         check(last_text.Contains("No destination"), "none set reported")
         frmMain.delete_files = False
     End Sub
+    ' --- DPF file fixer ---
+
+    Public Sub fixer_finds_moved_files_removes_gone_ones_and_saves()
+        empty_list()
+        Dim folder As String = new_folder("fixer")
+        Directory.CreateDirectory(Path.Combine(folder, "elsewhere"))
+        Dim moved As String = picture(Path.Combine(folder, "elsewhere"), "moved.jpg", 40, 30)
+        Dim dpf As String = Path.Combine(folder, "broken.dpf")
+        File.WriteAllLines(dpf, {"2,0,Standard 800x600", picture(folder, "a.jpg", 40, 30), Path.Combine(folder, "moved.jpg*"), Path.Combine(folder, "gone.jpg")})
+        answer(click("Yes"))
+        Invoke(window, "LoadFile", dpf)
+        Dim fixer As frmDPFFixer = open_form(Of frmDPFFixer)()
+        Dim missing As ListBox = GetField(fixer, "ListBox1")
+        same(2, missing.Items.Count, "missing entries listed")
+        answer(pick_folder(folder))
+        find(Of Button)(fixer, Function(b) b.Name = "btnSearch").PerformClick()
+        same(1, missing.Items.Count, "the moved file found")
+        missing.SelectedIndex = 0
+        find(Of Button)(fixer, Function(b) b.Name = "btnRemove").PerformClick()
+        same(0, missing.Items.Count, "the gone file removed")
+        find(Of Button)(fixer, Function(b) b.Name = "btnSave").PerformClick()
+        same("1,0,Standard 800x600", File.ReadAllLines(dpf)(0), "header brought up to date")
+        empty_list()
+        Invoke(window, "LoadFile", dpf)
+        same(0, frmMain.missing_file_count, "opens whole")
+        same("a.jpg,moved.jpg", list_names(), "list")
+        check(bold(1), "bookmark kept")
+        answer(pick_files(dpf))
+        press("mnuDPFfix")
+        fixer = open_form(Of frmDPFFixer)()
+        check(fixer IsNot Nothing, "the menu opens the fixer on a chosen file")
+        same(0, CType(GetField(fixer, "ListBox1"), ListBox).Items.Count, "nothing missing")
+        fixer.Close()
+    End Sub
+
+    ' --- Rotate, other programs, manual, About ---
+
+    Public Sub rotate_turns_a_copy_then_that_copy_in_place()
+        empty_list()
+        Dim folder As String = new_folder("rotate")
+        Invoke(window, "add_file", picture(folder, "r.jpg", 60, 40))
+        Invoke(window, "add_file", data_file(folder, "film.mp4"))
+        Invoke(window, "list_filled")
+        select_rows(0, 1)
+        press("btnRotate_right")
+        same("r_Rotated.jpg,film.mp4", list_names(), "the item refers to the copy; a film is left as it is")
+        same(New Size(40, 60), picture_size(Path.Combine(folder, "r_Rotated.jpg")), "turned copy")
+        same(New Size(60, 40), picture_size(Path.Combine(folder, "r.jpg")), "original kept")
+        same(Color.MistyRose, frmMain.lv1.BackColor, "list changed")
+        select_rows(0)
+        press("btnRotate_left")
+        same("r_Rotated.jpg,film.mp4", list_names(), "turned in place")
+        same(New Size(60, 40), picture_size(Path.Combine(folder, "r_Rotated.jpg")), "turned back")
+        press("btnDelete")
+        check(Not File.Exists(Path.Combine(folder, "r_Rotated.jpg")), "the copy leaves the disk with its item")
+    End Sub
+
+    Public Sub list_menu_opens_the_file_in_other_programs()
+        empty_list()
+        Dim folder As String = new_folder("others")
+        Dim filename As String = picture(folder, "edit me.jpg", 40, 30)
+        Invoke(window, "add_file", filename)
+        select_rows(0)
+        For Each name In {"mnuOpenForEdit", "mnuOpenWith", "mnuOpenForMove"}
+            CType(GetField(window, name), ToolStripMenuItem).PerformClick()
+        Next
+        Dim log As String = stub_log().Replace("\", "/")
+        check(log.Contains("mspaint.exe " & filename), "Paint: " & log)
+        check(log.Contains("rundll32.exe shell32.dll,OpenAs_RunDLL " & filename), "Open with")
+        check(log.Contains("explorer.exe /select," & filename), "Explorer showing the file")
+    End Sub
+
+    Public Sub help_shows_the_manual_and_about()
+        press("mnuHelp")
+        check(stub_log().Replace("\", "/").Contains("explorer.exe " & Application.StartupPath & "/manual.html"), "manual opened")
+        check(File.ReadAllText(Path.Combine(Application.StartupPath, "manual.html")).Contains("Folder Import"), "manual shipped")
+        answer(click("OK"))
+        press("mnuAbout")
+        check(last_text.Contains("DPF Manager") And last_text.Contains("Version 1.0"), "About: " & last_text)
+    End Sub
 End Module
