@@ -136,6 +136,20 @@ Public Module Tests
         same(2, frmMain.lv1.SelectedIndices(0), "Up")
     End Sub
 
+    Public Sub dragging_rows_moves_them_and_hovering_names_the_file()
+        four_pictures()
+        select_rows(0)
+        Dim target As Rectangle = frmMain.lv1.Items(2).Bounds
+        Dim screen As Point = frmMain.lv1.PointToScreen(New Point(target.X + 5, target.Y + 5))
+        Dim e As New DragEventArgs(New DataObject(frmMain.lv1.SelectedItems), 0, screen.X, screen.Y, DragDropEffects.Move, DragDropEffects.Move)
+        Invoke(window, "ListView1_DragOver", frmMain.lv1, e)
+        Invoke(window, "ListView1_DragDrop", frmMain.lv1, e)
+        same("b.jpg,c.jpg,a.jpg,d.jpg", list_names(), "a dropped on c")
+        Invoke(window, "ListView1_MouseMove", frmMain.lv1, New MouseEventArgs(MouseButtons.None, 0, target.X + 5, target.Y + 5, 0))
+        Dim tip As String = CType(GetField(window, "ToolTip1"), ToolTip).GetToolTip(frmMain.lv1)
+        check(tip.Contains("a.jpg") And tip.Contains("Original size = "), "tooltip: " & tip)
+    End Sub
+
     Public Sub delete_asks_first_for_several_rows_and_clear_empties_the_list()
         four_pictures()
         select_rows(0, 1)
@@ -213,6 +227,10 @@ Public Module Tests
         same(Path.Combine(folder, "b.jpg") & "*", lines(2).Replace("\", "/"), "bookmarked entry")
         same("DPF Manager - list.dpf", window.Text, "title")
         same(Color.Honeydew, frmMain.lv1.BackColor, "saved colour")
+        select_rows(3)
+        press("btnTop")
+        press("btnSave")
+        check(File.ReadAllLines(dpf)(1).EndsWith("d.jpg"), "Save writes the open file again")
     End Sub
 
     Public Sub open_reads_a_list_back_with_its_bookmarks_and_offers_to_add()
