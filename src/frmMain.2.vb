@@ -37,6 +37,7 @@ Partial Public Class frmMain
 
  
     Private Sub btnTransferTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTransferTo.Click
+
         Dim frm As New frmExportReport
         Dim FSO As Object
         Dim objFolder As Object
@@ -569,6 +570,7 @@ Partial Public Class frmMain
 
     ' drag and drop
     Private Sub ListView1_ItemDrag(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemDragEventArgs) Handles ListView1.ItemDrag
+
         Me.ListView1.AllowDrop = True
         ' The selected items collection is the drag data that DragEnter checks for by type name.
         Me.ListView1.DoDragDrop(Me.ListView1.SelectedItems, DragDropEffects.Move)
@@ -576,6 +578,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ListView1_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles ListView1.DragOver
+
         Static lockTaken As Boolean = False
 
         ' File drops from outside are flagged in the shared ext field. Internal moves need a row
@@ -614,6 +617,7 @@ Partial Public Class frmMain
 
 
     Private Sub ListView1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListView1.DragEnter
+
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             e.Effect = DragDropEffects.Copy
         Else

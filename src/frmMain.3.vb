@@ -250,11 +250,13 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOpen.Click
+
         Open_dpf_file()
 
     End Sub
 
     Private Sub mnuSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSave.Click
+
         If open_file <> "" Then
             save_file(open_file)
         Else
@@ -323,6 +325,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
+
         Open_dpf_file()
 
     End Sub
