@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' Mends a .dpf file whose entries name files that are gone: finds them in a folder, or drops
 ''' them, and writes the file back in the same form.

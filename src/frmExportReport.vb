@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.Drawing.Imaging
-
 ''' <summary>
 ''' Exports every list item, in list order, to frmMain.file_destination when shown, then lists
 ''' what it did.

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Runs every test of this assembly's Tests module in order and ends with "N passed, N failed".
 ''' </summary>
