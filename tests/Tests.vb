@@ -69,16 +69,18 @@ Public Module Tests
         empty_list()
         frmMain.file_extensions = "ixmelixjpgmp4mp3"
         Dim folder As String = new_folder("add")
-        Dim files() As String = {picture(folder, "beach.jpg", 64, 48), data_file(folder, "film.mp4"), data_file(folder, "song.mp3"), data_file(folder, "notes.txt")}
+        Dim dpf As String = Path.Combine(folder, "saved.dpf")
+        File.WriteAllLines(dpf, {"0,0,Standard 800x600", picture(new_folder("elsewhere"), "extra.jpg", 40, 30)})
+        Dim files() As String = {dpf, picture(folder, "beach.jpg", 64, 48), data_file(folder, "film.mp4"), data_file(folder, "song.mp3"), data_file(folder, "notes.txt")}
         answer(pick_files(files), click("OK"))
         press("btnAddFiles")
-        same("beach.jpg,film.mp4,song.mp3", list_names(), "list")
+        same("extra.jpg,beach.jpg,film.mp4,song.mp3", list_names(), "a list's items, then the files")
         check(last_text.Contains("1 file(s)"), "the refused file reported: " & last_text)
-        same("3", CType(GetField(window, "lblCount"), Label).Text, "count")
+        same("4", CType(GetField(window, "lblCount"), Label).Text, "count")
         check(CType(GetField(window, "btnSave"), Button).Enabled And CType(GetField(window, "btnTransferTo"), Button).Enabled, "Save and Transfer enabled")
         same(Color.MistyRose, frmMain.lv1.BackColor, "changed colour")
         check(CType(GetField(window, "btnDelete"), Button).Enabled, "item buttons enabled")
-        same(130 + 2 + 2, frmMain.list_size, "list size: a picture by unit size, the others by their size")
+        same(130 + 130 + 2 + 2, frmMain.list_size, "list size: a picture by unit size, the others by their size")
     End Sub
 
     Public Sub folder_import_adds_the_supported_files_in_name_order()
