@@ -546,17 +546,17 @@ Public Class Form5
         If Not IsNothing(frmEdit) Then  'a form has been shown before, but not terminated
             If Not frmEdit.IsDisposed Then
                 AddOwnedForm(frmEdit)
-                frmEdit.Show()
+                frmEdit.ShowDialog(Me)
                 frmEdit.BringToFront()
             Else
                 frmEdit = New frmEditFileList()
                 AddOwnedForm(frmEdit)
-                frmEdit.Show()
+                frmEdit.ShowDialog(Me)
             End If
         Else
             frmEdit = New frmEditFileList()
             AddOwnedForm(frmEdit)
-            frmEdit.Show()
+            frmEdit.ShowDialog(Me)
         End If
         'the frmEdit.show() triggers a sub that will actually do the checkbox entries 
     End Sub

@@ -128,13 +128,13 @@ Public Module Tests
     Public Sub shift_keys_move_and_plain_keys_select()
         four_pictures()
         select_rows(3)
-        Invoke(window, "ListView1_KeyDown", frmMain.lv1, New KeyEventArgs(Keys.Home Or Keys.Shift))
+        press_keys(frmMain.lv1, "key shift+Home")
         same("d.jpg,a.jpg,b.jpg,c.jpg", list_names(), "Shift+Home")
-        Invoke(window, "ListView1_KeyDown", frmMain.lv1, New KeyEventArgs(Keys.Down Or Keys.Shift))
+        press_keys(frmMain.lv1, "key shift+Down")
         same("a.jpg,d.jpg,b.jpg,c.jpg", list_names(), "Shift+Down")
-        Invoke(window, "ListView1_KeyDown", frmMain.lv1, New KeyEventArgs(Keys.End))
+        press_keys(frmMain.lv1, "key End")
         same(3, frmMain.lv1.SelectedIndices(0), "End selects the last row")
-        Invoke(window, "ListView1_KeyDown", frmMain.lv1, New KeyEventArgs(Keys.Up))
+        press_keys(frmMain.lv1, "key Up")
         same(2, frmMain.lv1.SelectedIndices(0), "Up")
     End Sub
 
@@ -500,30 +500,33 @@ Public Module Tests
     Public Sub file_types_are_added_and_removed_but_anything_stays()
         Dim added, removed As String
         Dim refused As New List(Of String)
-        Dim edit As frmEditFileList = Nothing
-        answer(Sub(options)
-                   find(Of Button)(options, Function(b) b.Name = "btnEdit").PerformClick()
-                   edit = open_form(Of frmEditFileList)()
-                   find(Of TextBox)(edit, Function(t) t.Name = "txtExtension").Text = "png"
-                   find(Of TextBox)(edit, Function(t) t.Name = "txtDescription").Text = "PNG picture"
-                   find(Of Button)(edit, Function(b) b.Text = "Add").PerformClick()
-                   Dim types As CheckedListBox = GetField(options, "CheckedListBox1")
-                   added = types.Items(types.Items.Count - 2) & "|" & types.Items(types.Items.Count - 1) & "|" & CType(GetField(edit, "ListBox1"), ListBox).Items.Count & "=" & types.Items.Count
-                   CType(GetField(edit, "ListBox1"), ListBox).SelectedIndex = CType(GetField(edit, "ListBox1"), ListBox).Items.Count - 1
-                   click_later(edit, "btnRemove")
-               End Sub, click("OK"), Sub(options)
-                                         refused.Add(last_text)
-                                         click_later(edit, "btnAdd")
-                                     End Sub, click("OK"), Sub(options)
-                                                               refused.Add(last_text)
-                                                               CType(GetField(edit, "ListBox1"), ListBox).SelectedIndex = CType(GetField(edit, "ListBox1"), ListBox).Items.Count - 2
-                                                               find(Of Button)(edit, Function(b) b.Text = "Remove").PerformClick()
-                                                               Dim types As CheckedListBox = GetField(options, "CheckedListBox1")
-                                                               removed = types.Items(types.Items.Count - 2)
-                                                               find(Of Button)(options, Function(b) b.Name = "btnCancel").PerformClick()
-                                                           End Sub)
+        Dim options As Form = Nothing
+        Dim edit As Form = Nothing
+        answer(Sub(frm)
+                   options = frm
+                   click_later(options, "btnEdit")
+               End Sub, Sub(frm)
+                            edit = frm
+                            press_keys(find(Of TextBox)(edit, Function(t) t.Name = "txtExtension"), "type png")
+                            press_keys(find(Of TextBox)(edit, Function(t) t.Name = "txtDescription"), "type PNG")
+                            find(Of Button)(edit, Function(b) b.Text = "Add").PerformClick()
+                            Dim types As CheckedListBox = GetField(options, "CheckedListBox1")
+                            added = types.Items(types.Items.Count - 2) & "|" & types.Items(types.Items.Count - 1) & "|" & CType(GetField(edit, "ListBox1"), ListBox).Items.Count & "=" & types.Items.Count
+                            CType(GetField(edit, "ListBox1"), ListBox).SelectedIndex = CType(GetField(edit, "ListBox1"), ListBox).Items.Count - 1
+                            click_later(edit, "btnRemove")
+                        End Sub, click("OK"), Sub(frm)
+                                                  refused.Add(last_text)
+                                                  click_later(edit, "btnAdd")
+                                              End Sub, click("OK"), Sub(frm)
+                                                                        refused.Add(last_text)
+                                                                        CType(GetField(edit, "ListBox1"), ListBox).SelectedIndex = CType(GetField(edit, "ListBox1"), ListBox).Items.Count - 2
+                                                                        find(Of Button)(edit, Function(b) b.Text = "Remove").PerformClick()
+                                                                        Dim types As CheckedListBox = GetField(options, "CheckedListBox1")
+                                                                        removed = types.Items(types.Items.Count - 2)
+                                                                        edit.Close()
+                                                                    End Sub, Sub(frm) find(Of Button)(options, Function(b) b.Name = "btnCancel").PerformClick())
         press("mnuSetDest")
-        same("(*.png) - PNG picture|(*.*) - Anything|14=14", added, "added before Anything, and shown")
+        same("(*.png) - PNG|(*.*) - Anything|14=14", added, "typed, added before Anything, and shown")
         check(refused(0).Contains("can't be removed"), "Anything kept: " & refused(0))
         check(refused(1).Contains("extension"), "empty extension refused: " & refused(1))
         same("(*.ra) - Real Audio Files", removed, "removed")
