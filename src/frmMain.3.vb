@@ -404,6 +404,7 @@ Partial Public Class frmMain
                 msg = MessageBox.Show("Add to the current list?", "What do you want to do?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
                 If msg = MsgBoxResult.No Then
                     clear_list()
+                    open_file = filename
                     image_to_show = 0
                     list_changed = False
                     background("green")

@@ -250,6 +250,10 @@ Public Module Tests
         answer(pick_files(dpf), click("Yes"))
         press("mnuOpen")
         same(8, frmMain.lv1.Items.Count, "added to the current list")
+        answer(pick_files(dpf), click("No"))
+        press("btnOpen")
+        same(4, frmMain.lv1.Items.Count, "the list replaced")
+        same("DPF Manager - list.dpf", window.Text, "title, and the file that Save writes, after replacing the list")
     End Sub
 
     Public Sub a_list_saved_for_another_device_offers_to_switch()
@@ -319,7 +323,12 @@ Public Module Tests
         same(1, frmMain.lv1.SelectedIndices(0), "wraps round")
         press("btnAddBookmark")
         check(Not bold(1), "unmarked")
-        same("", Invoke(window, "is_bookmark", Path.Combine(frmMain.lv1.Items(1).Tag.FolderName, "b.jpg")), "no mark")
+        same("", Invoke(window, "is_bookmark", frmMain.lv1.Items(1).Tag.FolderName & "b.jpg"), "no mark")
+        Dim marked As String = frmMain.lv1.Items(3).Tag.FolderName & "d.jpg"
+        answer(click("Yes"))
+        press("btnClear")
+        Invoke(window, "add_file", marked)
+        same("", Invoke(window, "is_bookmark", marked), "Clear drops the marks: the same file added again is unmarked")
     End Sub
 
     Public Sub closing_with_changes_offers_to_save()
@@ -749,5 +758,7 @@ Public Module Tests
         answer(click("OK"))
         press("mnuAbout")
         check(last_text.Contains("DPF Manager") And last_text.Contains("Version 1.0"), "About: " & last_text)
+        'About shows the running program's version (here the test runner's): the program's own is the version alone
+        same("1.0.0", CType(GetType(frmMain).Assembly.GetCustomAttributes(GetType(AssemblyInformationalVersionAttribute), False)(0), AssemblyInformationalVersionAttribute).InformationalVersion, "version")
     End Sub
 End Module
