@@ -85,6 +85,8 @@ Public Class ConfigOpt
             ' file again.
             Initialized = True
         Catch
+            ' The file is closed, so the next try can open it again.
+            FileSystem.FileClose(1)
             ConfigLoaded = False
 
         End Try

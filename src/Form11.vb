@@ -113,8 +113,14 @@ Partial Public Class Form11
 
         If filenamelist.Count > 0 Then
 
+            ' A file that can't be deleted (read-only or in use) is reported and kept, and the
+            ' rest are still deleted.
             For i = 1 To filenamelist.Count
-                IO.File.Delete(filenamelist.Item(i))
+                Try
+                    IO.File.Delete(filenamelist.Item(i))
+                Catch ex As Exception
+                    MessageBox.Show(filenamelist.Item(i) + " has not been deleted: " + ex.Message, "File not deleted!")
+                End Try
             Next
 
         End If

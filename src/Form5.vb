@@ -284,7 +284,7 @@ Public Class Form5
         frmMain.use_borders = use_borders
         frmMain.current_devicename = devices(current_device).name
         frmMain.current_device = current_device
-        ' Runs after the frmMain fields are set, because it reads frmMain.dest_size and list_size.
+        ' Runs after the frmMain fields are set, because it reads frmMain.dest_size.
         recalc_size()
 
         'if there are items in the queue and we've changed devices 
@@ -407,7 +407,7 @@ Public Class Form5
             filterstring = "*." & Microsoft.VisualBasic.Left(filterstring, filterstring.Length - 3)  'remove the last wildcards
 
             'Check for *.* and correct
-            If filterstring.LastIndexOf("*.*") > 0 Or file_extensions = "*.*" Then
+            If filterstring.LastIndexOf("*.*") >= 0 Or file_extensions = "*.*" Then
                 filterstring = "Anything|*.*"
                 file_extensions = "*.*"
             Else
@@ -510,7 +510,7 @@ Public Class Form5
         Else
             Exit Sub
         End If
-        If item_number = 0 Then Exit Sub  'Otherwise next line can cause error
+        If item_number < 0 Then Exit Sub  'Otherwise next line can cause error
         For list_pointer As Integer = 0 To item_number
             listitem = ConfigOpt.GetOption("file_type_item" & list_pointer)
             ' Blank entries are skipped, which shifts the indices of later items relative to the
@@ -641,8 +641,12 @@ Public Class Form5
                 tempstring = tempstring.Substring(tempstring.IndexOf(",") + 1)
             End While
             devices(device_pointer).checkstring = new_checkstring
+            ' Only the current device takes the screen's settings; the others are written back as
+            ' held, with their shifted checkstring.
+            loaded = (device_pointer = current_device)
             save_device(device_pointer)
         Next
+        loaded = True
         ' Reloading reapplies the shifted indices to the checkboxes of the current device.
         load_device(current_device)
     End Sub
@@ -686,9 +690,8 @@ Public Class Form5
             unit_size_change = False
         End If
         size_string = "("
-        ' The choice between Mb and kB follows frmMain.list_size, not exported_size. The Mb figure
-        ' is whole Mb, for example 2560 gives "2Mb".
-        If frmMain.list_size > 1024 Then
+        ' The Mb figure is whole Mb, for example 2560 gives "2Mb".
+        If exported_size > 1024 Then
             size_string = size_string & Microsoft.VisualBasic.Int((10 * (Microsoft.VisualBasic.Int(exported_size / 1024))) / 10).ToString & "Mb"
         Else
             size_string = size_string & exported_size.ToString & "kB"

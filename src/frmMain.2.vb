@@ -95,6 +95,7 @@ Partial Public Class frmMain
         foldernamelist = New Collection
         clashlist = New Collection
         If delete_subfolder = True Then
+            do_not_delete = False
             ' get contents from whole tree 
             Dim subfoldername As String
 
@@ -211,9 +212,9 @@ Partial Public Class frmMain
         End If
 
         ' or if it is not empty
-        If foldercheck = True Then
-            ' Clearing runs only after the clash check has passed or been accepted, and only when
-            ' the folder holds something that counts.
+        If foldercheck = True And ListView1.Items.Count > 0 Then
+            ' Clearing runs only after the clash check has passed or been accepted, only when
+            ' the folder holds something that counts, and only when there is something to export.
             If delete_subfolder = True Or delete_files = True Then
                 clear_destination()
             End If
@@ -593,7 +594,7 @@ Partial Public Class frmMain
         Dim selToggled As ListViewItem
 
         Try
-            pt = Me.PointToClient(New Point(e.X, e.Y))
+            pt = Me.ListView1.PointToClient(New Point(e.X, e.Y))
             selToggled = Me.ListView1.GetItemAt(pt.X, pt.Y)
 
             If selToggled Is Nothing Then

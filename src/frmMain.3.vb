@@ -100,10 +100,10 @@ Partial Public Class frmMain
             For n = 0 To a.Length - 1
                 a_item = a(n)
                 ' A path with no "." gives LastIndexOf = -1, so filetype is the whole lowercased
-                ' path. The test below treats any such path as a folder.
+                ' path. Folders are told apart by the file system, not by the name.
                 filetype = a_item.Substring(a_item.LastIndexOf(".") + 1).ToLower
 
-                If filetype = a_item.ToLower Then
+                If IO.Directory.Exists(a_item) Then
                     dropped_folder(a_item)
                 ElseIf filetype = "dpf" Then
                     add_images_from_dpf(a_item)
@@ -168,6 +168,8 @@ Partial Public Class frmMain
     Private Sub ListView1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.Click
         Dim tag As TagItem
 
+        ' A Ctrl+click can leave nothing selected.
+        If ListView1.SelectedItems.Count = 0 Then Exit Sub
         tag = ListView1.SelectedItems(0).Tag
 
 
@@ -345,6 +347,8 @@ Partial Public Class frmMain
                 LoadFile(OpenFileDialog1.FileName)
 
             Catch ex As Exception
+                ' LoadFile may stop with the list file still open.
+                FileClose(1)
                 MessageBox.Show("Sorry, problem loading file!", "File error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
             resize_enable(True)

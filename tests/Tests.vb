@@ -81,6 +81,14 @@ Public Module Tests
         same(Color.MistyRose, frmMain.lv1.BackColor, "changed colour")
         check(CType(GetField(window, "btnDelete"), Button).Enabled, "item buttons enabled")
         same(130 + 130 + 2 + 2, frmMain.list_size, "list size: a picture by unit size, the others by their size")
+        Dim broken As String = Path.Combine(folder, "broken.dpf")
+        File.WriteAllLines(broken, {"no header", picture(folder, "lost.jpg", 40, 30)})
+        answer(pick_files(broken), click("OK"))
+        press("btnAddFiles")
+        check(last_text.Contains("problem loading"), "a list that can't be read reported: " & last_text)
+        answer(pick_files(dpf))
+        press("btnAddFiles")
+        same(5, frmMain.lv1.Items.Count, "and the next list still opens")
     End Sub
 
     Public Sub folder_import_adds_the_supported_files_in_name_order()
@@ -101,10 +109,11 @@ Public Module Tests
     Public Sub dropping_files_and_a_folder_adds_them()
         empty_list()
         Dim folder As String = new_folder("drop")
-        Dim inner As String = new_folder("dropped_folder")
+        Dim inner As String = new_folder("dropped.folder")
         picture(inner, "x.jpg", 40, 30)
         Dim data As New DataObject(DataFormats.FileDrop, New String() {picture(folder, "p.jpg", 40, 30), inner})
         Dim e As New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+        answer(click("OK")) 'a refusal, should the folder be taken for a file
         Invoke(window, "ListView1_DragOver", frmMain.lv1, e)
         Invoke(window, "ListView1_DragDrop", frmMain.lv1, e)
         same("x.jpg,p.jpg", list_names(), "the folder's files, then the dropped file")
@@ -147,6 +156,11 @@ Public Module Tests
         Invoke(window, "ListView1_DragOver", frmMain.lv1, e)
         Invoke(window, "ListView1_DragDrop", frmMain.lv1, e)
         same("b.jpg,c.jpg,a.jpg,d.jpg", list_names(), "a dropped on c")
+        Dim last As Rectangle = frmMain.lv1.Items(3).Bounds
+        screen = frmMain.lv1.PointToScreen(New Point(last.X + 5, last.Bottom - 2))
+        e = New DragEventArgs(New DataObject(frmMain.lv1.SelectedItems), 0, screen.X, screen.Y, DragDropEffects.Move, DragDropEffects.Move)
+        Invoke(window, "ListView1_DragOver", frmMain.lv1, e)
+        same(DragDropEffects.Move, e.Effect, "the last row's lower edge takes a drop")
         Invoke(window, "ListView1_MouseMove", frmMain.lv1, New MouseEventArgs(MouseButtons.None, 0, target.X + 5, target.Y + 5, 0))
         Dim tip As String = CType(GetField(window, "ToolTip1"), ToolTip).GetToolTip(frmMain.lv1)
         check(tip.Contains("a.jpg") And tip.Contains("Original size = "), "tooltip: " & tip)
@@ -254,6 +268,14 @@ Public Module Tests
         press("btnOpen")
         same(4, frmMain.lv1.Items.Count, "the list replaced")
         same("DPF Manager - list.dpf", window.Text, "title, and the file that Save writes, after replacing the list")
+        Dim broken As String = Path.Combine(folder, "broken.dpf")
+        File.WriteAllLines(broken, {"no header"})
+        answer(pick_files(broken), click("No"), click("OK"))
+        press("btnOpen")
+        check(last_text.Contains("problem loading"), "reported: " & last_text)
+        answer(pick_files(dpf), click("OK"))
+        press("btnOpen")
+        same(4, frmMain.lv1.Items.Count, "the next list still opens")
     End Sub
 
     Public Sub a_list_saved_for_another_device_offers_to_switch()
@@ -369,6 +391,8 @@ Public Module Tests
         select_rows(2)
         Invoke(window, "ListView1_Click", frmMain.lv1, EventArgs.Empty)
         check(frmMagnifier.pbox.Image IsNot shown, "follows a click")
+        select_rows()
+        Invoke(window, "ListView1_Click", frmMain.lv1, EventArgs.Empty) 'a Ctrl+click that leaves nothing selected
         magnifier.Close()
         pump()
         check(Not frmMain.large_on And Not CType(GetField(window, "mnuShow_magnifier"), MenuItem).Checked, "closed by its close box")
@@ -511,8 +535,17 @@ Public Module Tests
         Dim refused As New List(Of String)
         Dim options As Form = Nothing
         Dim edit As Form = Nothing
+        Dim anything As Boolean
+        Dim other_device As String = "Other frame%5%640%480%False%True%20%ixmelixjpg%Selected types (*.jpg)|*.jpg|DPF files|*.dpf%0,%True%False%2%32768%100%"
+        ConfigOpt.SetOption("no_devices", "2")
+        ConfigOpt.SetOption("device1", other_device)
         answer(Sub(frm)
                    options = frm
+                   Dim types As CheckedListBox = GetField(options, "CheckedListBox1")
+                   types.SetItemChecked(0, False)
+                   types.SetItemChecked(types.Items.Count - 1, True)
+                   types.SelectedIndex = types.Items.Count - 1
+                   anything = types.GetItemChecked(types.Items.Count - 1)
                    click_later(options, "btnEdit")
                End Sub, Sub(frm)
                             edit = frm
@@ -539,6 +572,24 @@ Public Module Tests
         check(refused(0).Contains("can't be removed"), "Anything kept: " & refused(0))
         check(refused(1).Contains("extension"), "empty extension refused: " & refused(1))
         same("(*.ra) - Real Audio Files", removed, "removed")
+        check(anything, "Anything checked alone stays checked")
+        same(other_device, ConfigOpt.GetOption("device1"), "another device keeps its settings")
+        ConfigOpt.SetOption("no_devices", "1")
+        Dim count As String = ConfigOpt.GetOption("file_type_count")
+        Dim device0 As String = ConfigOpt.GetOption("device0")
+        ConfigOpt.SetOption("file_type_count", "0")
+        Dim fields() As String = device0.Split("%"c)
+        fields(9) = "0," 'the first type checked
+        ConfigOpt.SetOption("device0", String.Join("%", fields))
+        Dim types_shown As Integer
+        answer(Sub(frm)
+                   types_shown = CType(GetField(frm, "CheckedListBox1"), CheckedListBox).Items.Count
+                   find(Of Button)(frm, Function(b) b.Name = "btnCancel").PerformClick()
+               End Sub)
+        press("mnuSetDest")
+        same(1, types_shown, "a stored list of one type")
+        ConfigOpt.SetOption("file_type_count", count)
+        ConfigOpt.SetOption("device0", device0)
     End Sub
 
     Public Sub new_device_is_named_added_and_made_current()
@@ -641,6 +692,19 @@ Public Module Tests
         check(Not Directory.Exists(Path.Combine(dest, "sub")), "sub-folder deleted")
         check(File.Exists(Path.Combine(dest, "0001_wide.jpg")), "exported again")
         frmMain.delete_subfolder = False
+        frmMain.delete_files = True
+        empty_list()
+        answer(pick_folder(new_folder("empty")))
+        press("btnFolderImport")
+        Dim seen As String = ""
+        answer(Sub(frm)
+                   seen = all_text(frm)
+                   frm.Close()
+               End Sub, Sub(frm) frm.Close())
+        press("btnTransferTo")
+        check(seen.Contains("No files in the list"), "an empty list reported first: " & seen)
+        check(File.Exists(Path.Combine(dest, "0001_wide.jpg")), "and the destination kept")
+        frmMain.delete_files = False
     End Sub
 
     Public Sub export_warns_about_files_taken_from_the_destination()
@@ -650,6 +714,16 @@ Public Module Tests
         check(last_text.Contains("Source and destination file conflict"), "conflict reported: " & last_text)
         same(Nothing, report, "no export")
         same(1, Directory.GetFiles(dest).Length, "destination untouched")
+        select_rows(4)
+        Invoke(window, "delete")
+        Directory.CreateDirectory(Path.Combine(dest, "sub"))
+        Invoke(window, "add_file", picture(Path.Combine(dest, "sub"), "in_sub.jpg", 40, 30))
+        frmMain.use_prefix = True
+        frmMain.delete_subfolder = True
+        forget_answers() 'the report's answer, left from the refused export
+        export(click("Yes"), Sub(frm) frm.Close())
+        check(report IsNot Nothing, "with prefixes, a clash only in a sub-folder is exported after the warning")
+        frmMain.delete_subfolder = False
     End Sub
 
     Public Sub export_to_a_vanished_destination_opens_the_options()
@@ -670,9 +744,15 @@ Public Module Tests
         picture(dest, "old.jpg", 10, 10)
         frmMain.delete_files = True
         frmMain.mnucleardestination.Enabled = True
-        answer(click("Delete everything above"))
+        Dim stuck As String = picture(dest, "stuck.jpg", 10, 10)
+        answer(Sub(frm)
+                   File.Delete(stuck)
+                   Directory.CreateDirectory(stuck) 'listed, but can't be deleted as a file
+                   click_later(frm, "btnContinue")
+               End Sub, click("OK"))
         press("mnuClearDest")
         check(Not File.Exists(Path.Combine(dest, "old.jpg")), "cleared")
+        check(last_text.Contains("stuck.jpg has not been deleted"), "a file that can't be deleted reported: " & last_text)
         frmMain.file_destination = ""
         answer(click("OK"))
         press("mnuOpenDest")
