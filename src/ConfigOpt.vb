@@ -83,7 +83,7 @@ Public Class ConfigOpt
             FileSystem.FileClose(1)
             ' This stays False after a failed load, so the next GetOption or SetOption tries the
             ' file again.
-            Initialized = True
+            initialized = True
         Catch
             ' The file is closed, so the next try can open it again.
             FileSystem.FileClose(1)

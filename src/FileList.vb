@@ -20,12 +20,10 @@ Public Class FileList
     End Sub
 
     Public Sub BuildFileList()
-        Dim app_domain As AppDomain
         Dim nfile As String
         Dim i As Integer
-        Dim curmenuitem As New MenuItem
+        Dim curmenuitem As MenuItem
         'Builds file menu list from config file
-        app_domain = AppDomain.CurrentDomain
         For i = 1 To no_file_entries
             nfile = ConfigOpt.GetOption("fl_item" & i)
             'Skip empty entries

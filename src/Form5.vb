@@ -655,7 +655,6 @@ Public Class Form5
         Dim size_string As String
         Dim exported_size As Integer
         Dim test As Integer
-        Dim frm As New frmMain  'For access to variables if they can be called
 
         Dim file_extension As String
         ' With an empty list the size label is left untouched.
@@ -701,7 +700,7 @@ Public Class Form5
             ' Worked example: 16384 of 32768 gives 50%. test stays 0 when no space is set, which
             ' keeps the label black.
             test = CInt(Microsoft.VisualBasic.Int(100 * exported_size / frmMain.dest_size))
-            size_string = size_string & "/" & Microsoft.VisualBasic.Int(test).ToString & "%)"
+            size_string = size_string & "/" & test.ToString & "%)"
         Else
             size_string = size_string & ")"
         End If
@@ -942,7 +941,7 @@ Public Class Form5
         & devices(device_id).dest_size_index.ToString & "%" _
         & devices(device_id).dest_size.ToString & "%" _
         & devices(device_id).unit_size.ToString & "%"
-        ConfigOpt.SetOption("device" & device_id, record.ToString)
+        ConfigOpt.SetOption("device" & device_id, record)
     End Sub
 
     Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click

@@ -1,7 +1,5 @@
 Imports System.Drawing.Imaging
 Imports System.IO
-Imports AxWMPLib
-Imports WMPLib
 Imports VB = Microsoft.VisualBasic
 Partial Public Class frmMain
     Inherits Form
@@ -40,7 +38,6 @@ Partial Public Class frmMain
 
         Dim frm As New frmExportReport
         Dim FSO As Object
-        Dim objFolder As Object
 
         Me.Cursor = Cursors.WaitCursor
         Application.DoEvents()
@@ -69,8 +66,6 @@ Partial Public Class frmMain
         Dim strFileName As String
         Dim foldercheck As Boolean
         For Each strFileName In System.IO.Directory.GetFiles(strFolderName)
-
-            objFolder = FSO.GetFolder(strFolderName)
 
             ' A name with no dot gives LastIndexOf -1, so the whole path becomes the extension.
             ' This local hides the shared ext field.
@@ -243,7 +238,6 @@ Partial Public Class frmMain
     Private Sub delete()
         Dim strExt As String
         Dim intPosition As Integer
-        Dim intCount As Integer
 
         If ListView1.SelectedItems.Count = 0 Then
             Exit Sub
@@ -252,7 +246,6 @@ Partial Public Class frmMain
         ' 5 selected this is 3, where the row after the block ends up once the block is removed.
         ' With rows 2 and 7 it is 6. It is clamped to the last row after removal.
         intPosition = ListView1.SelectedIndices(ListView1.SelectedItems.Count - 1) - ListView1.SelectedItems.Count + 1
-        intCount = ListView1.Items.Count
         If ListView1.SelectedItems.Count > 1 Then
             If MessageBox.Show("You are about to delete " & ListView1.SelectedItems.Count.ToString & " items. Do you wish to continue?", "Multiple items selected for deletion", _
                             MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = MsgBoxResult.No Then

@@ -2,7 +2,6 @@ Option Strict Off
 
 Imports System.IO
 Imports System.Runtime.InteropServices
-Imports WMPLib
 Imports Microsoft.VisualBasic
 
 Partial Public Class frmMain
@@ -380,7 +379,6 @@ Partial Public Class frmMain
         Dim end_count As Integer
         Dim devicename As String
         Dim stepby As Integer
-        Dim tag As TagItem
 
         Dim msg As MsgBoxResult
         Dim MsgBoxResult1 As MsgBoxResult
@@ -476,8 +474,6 @@ Partial Public Class frmMain
         missing_file_count = 0
         unsupported_file_count = 0
 
-        Dim add_item As Boolean
-
         While Not EOF(1)
 
             full_filename = LineInput(1)
@@ -492,9 +488,7 @@ Partial Public Class frmMain
 
             ' Paths that no longer exist are counted as missing and not added to the list.
             If System.IO.File.Exists(full_filename) Then
-                tag = New TagItem(full_filename)
                 add_file(full_filename)
-                add_item = True
             Else
                 missing_file_count = missing_file_count + 1
             End If

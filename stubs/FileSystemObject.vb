@@ -7,9 +7,5 @@ Namespace Scripting
         Public Function FolderExists(ByVal folderspec As String) As Boolean
             Return System.IO.Directory.Exists(folderspec)
         End Function
-
-        Public Function GetFolder(ByVal folderspec As String) As System.IO.DirectoryInfo
-            Return New System.IO.DirectoryInfo(folderspec)
-        End Function
     End Class
 End Namespace
