@@ -267,7 +267,7 @@ Public Class Form5
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
-        Dim MsgBoxResult As MsgBoxResult
+        Dim answer As MsgBoxResult
         frmMain.exp_width = exp_width
         frmMain.exp_height = exp_height
         frmMain.unit_size = unit_size
@@ -353,9 +353,8 @@ Public Class Form5
             save_device(0)
         Else
             If check_for_change(current_device) = 1 Then  'ask if they want to save
-                MsgBoxResult = MessageBox.Show("Do you want to save changes to " & devices(current_device).name & "?", "Device parameters changed", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-                ' 6 is the numeric value of Yes.
-                If MsgBoxResult = 6 Then
+                answer = MessageBox.Show("Do you want to save changes to " & devices(current_device).name & "?", "Device parameters changed", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                If answer = MsgBoxResult.Yes Then
                     save_device(current_device)
                 End If
             End If
@@ -384,8 +383,6 @@ Public Class Form5
     End Sub
 
     Private Sub CheckedListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckedListBox1.SelectedIndexChanged
-        Dim testing As Boolean = False
-        If file_extensions = "ixmelix*.*" Then testing = True
         file_extensions = ""
         filterstring = ""
         Dim pointer As Integer
@@ -411,7 +408,6 @@ Public Class Form5
                 filterstring = "Anything|*.*"
                 file_extensions = "*.*"
             Else
-                testing = False  'don't allow the user to uncheck his own autochecked box
                 ' The last list item is taken to be the Anything entry. It is unchecked whenever a
                 ' specific selection stands.
                 CheckedListBox1.SetItemChecked(CheckedListBox1.Items.Count - 1, False)
@@ -654,7 +650,7 @@ Public Class Form5
     Private Sub recalc_size()
         Dim size_string As String
         Dim exported_size As Integer
-        Dim test As Integer
+        Dim percent As Integer
 
         Dim file_extension As String
         ' With an empty list the size label is left untouched.
@@ -697,15 +693,15 @@ Public Class Form5
         End If
         size_string = size_string & " Exported"
         If frmMain.dest_size > 0 Then
-            ' Worked example: 16384 of 32768 gives 50%. test stays 0 when no space is set, which
+            ' Worked example: 16384 of 32768 gives 50%. percent stays 0 when no space is set, which
             ' keeps the label black.
-            test = CInt(Microsoft.VisualBasic.Int(100 * exported_size / frmMain.dest_size))
-            size_string = size_string & "/" & test.ToString & "%)"
+            percent = CInt(Microsoft.VisualBasic.Int(100 * exported_size / frmMain.dest_size))
+            size_string = size_string & "/" & percent.ToString & "%)"
         Else
             size_string = size_string & ")"
         End If
         frmMain.sizelabel.Text = size_string
-        If test > 100 Then
+        If percent > 100 Then
             frmMain.sizelabel.ForeColor = Color.Red
         Else
             frmMain.sizelabel.ForeColor = Color.Black
@@ -1006,12 +1002,12 @@ Public Class Form5
 
     Private Sub cbxDevice_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxDevice.SelectedIndexChanged
         If loaded Then
-            Dim MsgBoxResult As MsgBoxResult
+            Dim answer As MsgBoxResult
             ' current_device still names the device being left, so any changes are offered for
             ' saving before the switch.
             If check_for_change(current_device) = 1 Then
-                MsgBoxResult = MessageBox.Show("Do you want to save changes to " & devices(current_device).name & " ?", "Device parameters changed", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-                If MsgBoxResult = 6 Then
+                answer = MessageBox.Show("Do you want to save changes to " & devices(current_device).name & " ?", "Device parameters changed", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                If answer = MsgBoxResult.Yes Then
                     save_device(current_device)
                 End If
             End If
@@ -1035,8 +1031,7 @@ Public Class Form5
     End Sub
     '
     Private Function check_for_change(ByVal device_id As Integer) As Integer
-        ' This local hides the Shared current_device. Here it holds the stored record string.
-        Dim current_device As String = ConfigOpt.GetOption("device" & device_id)
+        Dim stored_record As String = ConfigOpt.GetOption("device" & device_id)
         Dim test_device As String = devices(device_id).name &
         "%" & exp_size_index.ToString &
         "%" & exp_width.ToString &
@@ -1054,7 +1049,7 @@ Public Class Form5
         "%" & unit_size.ToString &
         "%"
 
-        If test_device = current_device Then
+        If test_device = stored_record Then
             check_for_change = 0
 
         Else

@@ -24,8 +24,8 @@ Partial Public Class frmMain
     Public Shared foldernamelist As Collection
     Public Shared clashlist As Collection
 
-    Private Shared ext As Boolean
-    Private Shared frm2 As frmMagnifier
+    Private Shared external_drop As Boolean
+    Private Shared magnifier As frmMagnifier
 
     Public Shared list_changed As Boolean
     ''' <summary>
@@ -68,7 +68,6 @@ Partial Public Class frmMain
         For Each strFileName In System.IO.Directory.GetFiles(strFolderName)
 
             ' A name with no dot gives LastIndexOf -1, so the whole path becomes the extension.
-            ' This local hides the shared ext field.
             Dim ext As String = strFileName.Substring(strFileName.LastIndexOf(".") + 1).ToLower()
             Dim dot As Boolean = Strings.Left((strFileName.Substring(strFileName.LastIndexOfAny("\/".ToCharArray) + 1).ToLower()), 2) = "._"
             ' Thumbnail caches, shortcuts, ini files, .DS_Store and names starting with "._" do
@@ -306,7 +305,7 @@ Partial Public Class frmMain
 
                 ' view previous picture (after deletion)
                 If large_on = True Then
-                    frm2.show_file(itm.FolderName & itm.FileName)
+                    magnifier.show_file(itm.FolderName & itm.FileName)
                 End If
 
                 Me.lblCount.Text = ListView1.Items.Count
@@ -575,30 +574,30 @@ Partial Public Class frmMain
 
         Static lockTaken As Boolean = False
 
-        ' File drops from outside are flagged in the shared ext field. Internal moves need a row
+        ' File drops from outside are flagged in external_drop. Internal moves need a row
         ' under the pointer.
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
-            ext = True
+            external_drop = True
         Else
-            ext = False
+            external_drop = False
         End If
 
         Dim pt As Point
-        Dim selToggled As ListViewItem
+        Dim overItem As ListViewItem
 
         Try
             pt = Me.ListView1.PointToClient(New Point(e.X, e.Y))
-            selToggled = Me.ListView1.GetItemAt(pt.X, pt.Y)
+            overItem = Me.ListView1.GetItemAt(pt.X, pt.Y)
 
-            If selToggled Is Nothing Then
-                If ext = False Then
+            If overItem Is Nothing Then
+                If external_drop = False Then
                     e.Effect = DragDropEffects.None
                     Exit Sub
                 End If
             End If
-            If ext = False Then
-                ' Reaching this line with ext False means a row was found, so selToggled is set.
-                selToggled.EnsureVisible()
+            If external_drop = False Then
+                ' Reaching this line means a row was found, so overItem is set.
+                overItem.EnsureVisible()
                 e.Effect = DragDropEffects.Move
                 Exit Sub
             End If

@@ -27,7 +27,7 @@ Partial Public Class frmMain
 
     Private Shared success As Boolean
 
-    Private Shared frm3 As frmDPFPreview
+    Private Shared dpf_preview As frmDPFPreview
 
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Friend WithEvents btnTransferTo As System.Windows.Forms.Button
@@ -49,9 +49,9 @@ Partial Public Class frmMain
         Dim overItem As ListViewItem = ListView1.GetItemAt(targetPoint.X, targetPoint.Y)
         Dim n As Integer
 
-        ' ext picks the branch: False reorders items already in the list, True adds dropped files
-        ' or folders. The external branch sets it back to False when done.
-        If ext = False Then
+        ' external_drop picks the branch: False reorders items already in the list, True adds
+        ' dropped files or folders. The external branch sets it back to False when done.
+        If external_drop = False Then
             If overItem Is Nothing Then
                 Exit Sub
             End If
@@ -139,7 +139,7 @@ Partial Public Class frmMain
                 Next
             End If
             list_filled()
-            ext = False
+            external_drop = False
         End If
 
         lblCount.Text = ListView1.Items.Count
@@ -175,7 +175,7 @@ Partial Public Class frmMain
         ' The selected item is read first. The magnifier only shows it while large_on is set.
         If large_on = False Then Exit Sub
 
-        frm2.show_file(tag.FolderName & tag.FileName)
+        magnifier.show_file(tag.FolderName & tag.FileName)
 
 
         GC.Collect()
@@ -197,7 +197,7 @@ Partial Public Class frmMain
         If ListView1.Items.Count > 0 Then
             frmDPFPreview.dpfpbox.Image = Nothing
 
-            frm3.show_file(tag.FolderName & tag.FileName)
+            dpf_preview.show_file(tag.FolderName & tag.FileName)
 
             pic_index += 1
             ' Wrap round so the preview loops over the list forever.
@@ -246,7 +246,7 @@ Partial Public Class frmMain
             mnuShow_dpf.Checked = True
             show_dpf()
         Else
-            frm3.Close()
+            dpf_preview.Close()
         End If
     End Sub
 
@@ -378,13 +378,12 @@ Partial Public Class frmMain
 
         Dim end_count As Integer
         Dim devicename As String
-        Dim stepby As Integer
+        Dim device_number As Integer
 
-        Dim msg As MsgBoxResult
-        Dim MsgBoxResult1 As MsgBoxResult
-        Dim msgresult As MsgBoxResult
-        Dim msgs As MsgBoxResult
-        Dim btnSelect As MsgBoxResult
+        Dim add_to_list As MsgBoxResult
+        Dim launch_fixer As MsgBoxResult
+        Dim change_device As MsgBoxResult
+        Dim change_types As MsgBoxResult
 
 
         ' Loading tmp.tmp only redraws the current list. It is not added to the recent file list
@@ -403,8 +402,8 @@ Partial Public Class frmMain
         If ListView1.Items.Count > 0 Then
             ' With new_file set, the old list is cleared without asking.
             If new_file = False Then
-                msg = MessageBox.Show("Add to the current list?", "What do you want to do?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
-                If msg = MsgBoxResult.No Then
+                add_to_list = MessageBox.Show("Add to the current list?", "What do you want to do?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
+                If add_to_list = MsgBoxResult.No Then
                     clear_list()
                     open_file = filename
                     image_to_show = 0
@@ -434,11 +433,11 @@ Partial Public Class frmMain
 
         Dim full_filename As String = LineInput(1)
 
-        ' Header fields: last item index, device number (stepby), then the device name.
+        ' Header fields: last item index, device number, then the device name.
         end_count = Integer.Parse(Microsoft.VisualBasic.Left(full_filename, full_filename.IndexOf(",")))
 
         full_filename = full_filename.Substring(full_filename.IndexOf(",") + 1)
-        stepby = Integer.Parse(Microsoft.VisualBasic.Left(full_filename, full_filename.IndexOf(",")))
+        device_number = Integer.Parse(Microsoft.VisualBasic.Left(full_filename, full_filename.IndexOf(",")))
         full_filename = full_filename.Substring(full_filename.IndexOf(",") + 1)
 
         devicename = full_filename
@@ -457,13 +456,12 @@ Partial Public Class frmMain
                 background("red")
             Else
 
-                msgs = MessageBox.Show("This file was saved with the " & devicename & " type device." & vbCrLf & _
+                change_device = MessageBox.Show("This file was saved with the " & devicename & " type device." & vbCrLf & _
                 "The current device is " & current_devicename & "." & vbCrLf & "Do you wish to change the current device to " & devicename & "?", "Different device names detected", MessageBoxButtons.YesNo)
 
-                If msgs = MsgBoxResult.Yes Then
-                    ' stepby, the device number from the file header, is passed on with the device
-                    ' name.
-                    load_new_device(stepby, devicename)
+                If change_device = MsgBoxResult.Yes Then
+                    ' The device number from the file header is passed on with the device name.
+                    load_new_device(device_number, devicename)
                 End If
             End If
         End If
@@ -507,25 +505,25 @@ Partial Public Class frmMain
         ' MessageBox.Show returns a DialogResult. Comparing it with MsgBoxResult relies on Option
         ' Strict Off and on both enums giving Yes and No the same values (6 and 7).
         If missing_file_count > 0 And unsupported_file_count = 0 Then
-            MsgBoxResult1 = MessageBox.Show("There are " & missing_file_count.ToString & " missing files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
-            If MsgBoxResult1 = MsgBoxResult.Yes Then
+            launch_fixer = MessageBox.Show("There are " & missing_file_count.ToString & " missing files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            If launch_fixer = MsgBoxResult.Yes Then
                 fire_up_fixer(filename)
             End If
             success = True
             background("red")
         ElseIf missing_file_count > 0 And unsupported_file_count > 0 Then
-            msgresult = MessageBox.Show("There are " & missing_file_count.ToString & " missing  and " & unsupported_file_count.ToString & " unsupported files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            launch_fixer = MessageBox.Show("There are " & missing_file_count.ToString & " missing  and " & unsupported_file_count.ToString & " unsupported files, do you want to launch the DPF File Fixer?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
 
-            If msgresult = MsgBoxResult.Yes Then
+            If launch_fixer = MsgBoxResult.Yes Then
                 fire_up_fixer(filename)
             End If
             success = True
             background("red")
         ElseIf unsupported_file_count > 0 And missing_file_count = 0 Then
             Dim types_form As Form5
-            btnSelect = MessageBox.Show("There are " & unsupported_file_count.ToString & " unsupported files, do you want to change the supported file types?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
+            change_types = MessageBox.Show("There are " & unsupported_file_count.ToString & " unsupported files, do you want to change the supported file types?", "Problems with items in DPF file", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
 
-            If btnSelect = MsgBoxResult.Yes Then
+            If change_types = MsgBoxResult.Yes Then
                 types_form = New Form5
                 types_form.Show()
 

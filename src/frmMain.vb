@@ -907,7 +907,7 @@ Partial Public Class frmMain
 
     Private Sub update_size()
         Dim size_string As String = "("
-        Dim test As Integer
+        Dim percent As Integer
         If list_size > 1024 Then
             size_string = size_string & Int(list_size / 1024).ToString & "Mb"
         Else
@@ -915,13 +915,13 @@ Partial Public Class frmMain
         End If
         size_string = size_string & " Exported"
         If dest_size > 0 Then
-            test = CInt(Int(100 * list_size / dest_size))
-            size_string = size_string & "/" & test.ToString & "%)"
+            percent = CInt(Int(100 * list_size / dest_size))
+            size_string = size_string & "/" & percent.ToString & "%)"
         Else
             size_string = size_string & ")"
         End If
         lblSize.Text = size_string
-        If test > 100 Then
+        If percent > 100 Then
             lblSize.ForeColor = Color.Red
         Else
             lblSize.ForeColor = Color.Black
@@ -1111,7 +1111,7 @@ Partial Public Class frmMain
                 ListView1.SelectedItems.Clear()
                 item.Selected = True
                 item.EnsureVisible()
-                If large_on Then frm2.show_file(tag.FolderName & tag.FileName)
+                If large_on Then magnifier.show_file(tag.FolderName & tag.FileName)
                 Exit For
             End If
         Next
@@ -1157,8 +1157,8 @@ Partial Public Class frmMain
     Private Sub reset_layout()
         Me.Location = New Point(20, 20)
         Me.ClientSize = New Size(404, 553)
-        If large_on Then frm2.first_place()
-        If dpf_on Then frm3.first_place()
+        If large_on Then magnifier.first_place()
+        If dpf_on Then dpf_preview.first_place()
     End Sub
 
     Private Sub mnuResetLayout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuResetLayout.Click, btnResetView.Click
@@ -1207,7 +1207,7 @@ Partial Public Class frmMain
                     item.Text = CType(item.Tag, TagItem).FileName
                     CreateThumbNail(target)
                     item.ImageIndex = ImageList1.Images.Count - 1
-                    If large_on Then frm2.show_file(target)
+                    If large_on Then magnifier.show_file(target)
                     list_changed = True
                     background("red")
             End Select
