@@ -1,5 +1,5 @@
 ''' <summary>
-''' One test a job, in the order of the issues, then the rules and error paths the jobs rest on.
+''' One test a job, in the order of the program's menus and buttons, then the rules and error paths the jobs rest on.
 ''' </summary>
 Public Module Tests
 
@@ -8,7 +8,7 @@ Public Module Tests
     Public Sub starts_with_the_shipped_settings()
         start()
         same("DPF Manager", window.Text, "title")
-        check(window.Visible, "the window window shown")
+        check(window.Visible, "the window shown")
         same(4, window.Menu.MenuItems.Count, "menus")
         same(New Size(54, 36), CType(GetField(window, "ImageList1"), ImageList).ImageSize, "medium thumbnails")
         same(800, frmMain.exp_width, "export width")
