@@ -67,10 +67,8 @@ Public Class ConfigOpt
                 setting = FileSystem.LineInput(1)
                 'Break the setting into two parts:
                 'setting name and actual setting value
-                'However the first character is the integer flag that 
-                'contains format information for the setting
                 ib = InStr(setting, "=")
-                'save entire line minus initial character as the value of the setting
+                'save the rest of the line after the "=" as the value of the setting
                 If ib <> 0 Then 'Make sure there are no errors in the code
                     ' Only the first "=" splits the line. For example, "a=b=c" gives ib 2, so the
                     ' key is "a" and the value is "b=c".

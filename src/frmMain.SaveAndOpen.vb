@@ -237,7 +237,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub btndpf_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndpf.Click
+    Private Sub btndpf_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndpf.Click
         show_dpf()
     End Sub
 
