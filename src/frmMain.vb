@@ -1,14 +1,3 @@
-#Region "using"
-Imports System.Threading
-Imports System.IO.DirectoryInfo
-Imports System.IO.DriveInfo
-Imports System.IO.FileInfo
-Imports System.Data.DataSet
-Imports Microsoft.Win32.Registry
-Imports System.IO
-
-#End Region
-
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
