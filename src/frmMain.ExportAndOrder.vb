@@ -572,8 +572,6 @@ Partial Public Class frmMain
 
     Private Sub ListView1_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles ListView1.DragOver
 
-        Static lockTaken As Boolean = False
-
         ' File drops from outside are flagged in external_drop. Internal moves need a row
         ' under the pointer.
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
